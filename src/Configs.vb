@@ -129,7 +129,7 @@ Public Class CfgFile
                 Dim strRawData As String = File.ReadAllText(_cfgFile, _cfgFileEncoding)
                 ' Each piece is trimmed next, which also strips any line-break character left over
                 ' from the split.
-                For Each sLine As String In strRawData.Split(vbCrLf)
+                For Each sLine As String In strRawData.Split(vbLf)
                     ' A malformed line is skipped on its own without stopping the rest of the
                     ' load.
                     Try

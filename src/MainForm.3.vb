@@ -93,9 +93,9 @@ Partial Public Class MainForm
         Dim label As String
 
         Dim m_lst As List(Of VPKArchive) = New List(Of VPKArchive)
-        ' Entries are picked by a case-insensitive suffix match, so any entry whose FullPath ends
-        ' with rootname is listed, whatever comes before it.
-        m_lst = VpkCabinet.FindAll(Function(p) p.FullPath.ToLower.EndsWith(rootname.ToLower))
+        ' Entries are picked by their parent path (Folder), compared case-insensitively, so the
+        ' selected folder lists its sub-folders and files.
+        m_lst = VpkCabinet.FindAll(Function(p) p.Folder.ToLower = rootname.ToLower)
 
         'for folders
         For Each vpki As VPKArchive In m_lst
@@ -194,6 +194,9 @@ Partial Public Class MainForm
         m_hostip = cfg.GetKeyValue("HostIP", "192.168.23.1", CfgFile.Types.Strings)
         m_hostport = cfg.GetKeyValue("HostPort", "1337", CfgFile.Types.Strings)
         m_buffer = cfg.GetKeyValue("Buffer", "4096", CfgFile.Types.Strings)
+        'update server
+        url_input = cfg.GetKeyValue("UpdateURL", "", CfgFile.Types.Strings)
+        url_manual = url_input <> ""
         'rename
         m_regionlayout = cfg.GetKeyValue("RenameRegionLayout", "USA\EUR\ASIA\KOR\JPN", CfgFile.Types.Strings)
         m_gameidlayout = cfg.GetKeyValue("RenameGameIDLayout", "XXXX#####", CfgFile.Types.Strings)
@@ -234,6 +237,8 @@ Partial Public Class MainForm
         cfg.AddKey("HostIP", m_hostip)
         cfg.AddKey("HostPort", m_hostport)
         cfg.AddKey("Buffer", m_buffer)
+        'update server
+        cfg.AddKey("UpdateURL", url_input)
         'rename
         cfg.AddKey("RenameRegionLayout", m_regionlayout)
         cfg.AddKey("RenameGameIDLayout", m_gameidlayout)
@@ -391,7 +396,7 @@ Partial Public Class MainForm
         SaveHashesToSFVFileToolStripMenuItem.Checked = m_savehashes
         ScanAllFilesToolStripMenuItem.Checked = m_fullvpkscan
         ToolStripComboBoxCompression.Text = m_vpkcompression
-        CreateVpkMode = If(m_fullvpk, CREATEMODE.fullvpk, CREATEMODE.instascevpk)
+        CreateVpkMode = If(m_fullvpk, CREATEMODE.Full, CREATEMODE.Installer)
         'load the buttons
         ButtonDetail.Visible = If(m_standardbtn = True, False, True)
         ButtonBrowse.Visible = If(m_standardbtn = False, False, True)
@@ -443,23 +448,8 @@ Partial Public Class MainForm
 
         'load the commandline startup arugments
         For Each Item As String In My.Application.CommandLineArgs
-            ' Only the .vpk test is guarded by File.Exists; .bin and .zip arguments are accepted
-            ' whether or not the file exists. Only the first matching argument is opened.
-            If (File.Exists(Item) AndAlso Item.ToLower.EndsWith(".vpk")) OrElse Item.ToLower.EndsWith(".bin") OrElse Item.ToLower.EndsWith(".zip") Then
-                LoadVPKMode = LOADMODE.File
-                VPKFile = Item
-                VPKFolder = Nothing
-                System.Threading.Thread.Sleep(64)
-                LoadVPK()
-                Exit For
-            ElseIf Directory.Exists(Item) Then
-                LoadVPKMode = LOADMODE.Folder
-                VPKFile = Nothing
-                VPKFolder = Item
-                System.Threading.Thread.Sleep(64)
-                LoadVPK()
-                Exit For
-            End If
+            ' Only the first argument that is a package or a folder is opened.
+            If OpenSource(Item) Then Exit For
         Next
 
     End Sub

@@ -336,7 +336,7 @@ Partial Public Class MainForm
     ''' </summary>
     Private Sub BackgroundWorkerLoad_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorkerLoad.RunWorkerCompleted
         Me.Cursor = Cursors.Default
-        LabelLoading.Invoke(Sub() LabelLoading.Visible = False)
+        LabelLoading.Visible = False
         'Enable/Disable Load button
         If LoadVPKMode = LOADMODE.File Then
             If IO.File.Exists(VPKFile) Then BrowseLocationToolStripMenuItem.Enabled = True Else BrowseLocationToolStripMenuItem.Enabled = False

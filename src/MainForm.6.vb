@@ -370,7 +370,7 @@ Partial Public Class MainForm
                                     ' Each pattern is turned into bytes with ASCII encoding, so
                                     ' any non-ASCII character in criticalcodes becomes "?" before
                                     ' the search.
-                                    Dim findcode As Long = Functions.FindByte(buffer, Text.Encoding.ASCII.GetBytes(criticalcode))
+                                    Dim findcode As Long = Functions.FindByte(buffer, System.Text.Encoding.ASCII.GetBytes(criticalcode))
                                     ' Only a positive result counts as a hit.
                                     If findcode > 0 Then
                                         IS_SUSP = True
@@ -501,7 +501,7 @@ Partial Public Class MainForm
                                     Throw New Exception("Operation aborted.")
                                 End If
 
-                                Dim findcode As Long = Functions.FindByte(buffer, Text.Encoding.ASCII.GetBytes(criticalcode))
+                                Dim findcode As Long = Functions.FindByte(buffer, System.Text.Encoding.ASCII.GetBytes(criticalcode))
                                 If findcode > 0 Then
                                     IS_SUSP = True
                                     IS_SUSP_FILE = _filename
