@@ -1,0 +1,58 @@
+Imports System.Reflection
+Imports VPK_Viewer
+
+''' <summary>
+''' Runs the main form in the test's thread without showing it: MainForm_Load (and its self-check)
+''' never runs, the tests call what the menus and the start call, and pump the thread's messages.
+''' </summary>
+Public Module Harness
+    Public Function CallPrivate(target As Object, name As String, ParamArray args As Object()) As Object
+        Dim method As MethodInfo = target.GetType().GetMethods(BindingFlags.Instance Or BindingFlags.Static Or BindingFlags.NonPublic Or BindingFlags.Public).
+            First(Function(m) m.Name = name AndAlso m.GetParameters().Length = args.Length)
+        Try
+            Return method.Invoke(target, args)
+        Catch ex As TargetInvocationException
+            Throw ex.InnerException
+        End Try
+    End Function
+
+    Public Sub PumpUntil(condition As Func(Of Boolean), Optional seconds As Integer = 30)
+        Dim watch As Stopwatch = Stopwatch.StartNew()
+        While Not condition() AndAlso watch.Elapsed.TotalSeconds < seconds
+            Application.DoEvents()
+            Threading.Thread.Sleep(5)
+        End While
+        Application.DoEvents()
+        Assert.True(condition(), "timed out")
+    End Sub
+
+    Public Function NewForm() As MainForm
+        m_showconfirmation = False
+        Dim form As New MainForm
+        CreateHandles(form)
+        Return form
+    End Function
+
+    ''' <summary>Hidden controls get their window handles as shown ones do, so their events run.</summary>
+    Private Sub CreateHandles(control As Control)
+        Dim handle As IntPtr = control.Handle
+        For Each child As Control In control.Controls
+            CreateHandles(child)
+        Next
+    End Sub
+
+    ''' <summary>Opens a package file or folder the way a command-line argument opens it, and waits.</summary>
+    Public Function Open(form As MainForm, source As String) As MainForm
+        Assert.True(CallPrivate(form, "OpenSource", source))
+        PumpUntil(Function() Not form.BackgroundWorkerLoad.IsBusy AndAlso form.FileToolStripMenuItem.Enabled AndAlso m_selthread(form) Is Nothing)
+        Return form
+    End Function
+
+    Private Function m_selthread(form As MainForm) As Threading.Thread
+        Return form.m_selthread
+    End Function
+
+    Public Function Items(form As MainForm) As String()
+        Return form.ListViewFiles.Items.Cast(Of ListViewItem).Select(Function(i) i.Text & "|" & i.SubItems(1).Text).ToArray
+    End Function
+End Module

@@ -1,0 +1,69 @@
+Imports VPK_Viewer
+
+Public Class MainFormTests
+    Implements IDisposable
+
+    Private ReadOnly dir As String = Sample.Write()
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Directory.Delete(dir, True)
+    End Sub
+
+    <Fact>
+    Public Sub StartCreatesTheFormAndReadsTheSettings()
+        INIFile = Path.Combine(dir, "VPKViewer.ini")
+        File.WriteAllText(INIFile, "ShowName=False" & vbCrLf & "HostIP=127.0.0.1" & vbLf & "UpdateURL=http://127.0.0.1:8000/" & vbLf)
+        Dim form = NewForm()
+        CallPrivate(form, "LoadSettings")
+        Assert.False(m_showname)
+        Assert.Equal("127.0.0.1", m_hostip)
+        Assert.True(url_manual)
+        Assert.Equal("http://127.0.0.1:8000/", url_input)
+        Assert.NotNull(form.MenuStripTool.Items.Cast(Of ToolStripItem).FirstOrDefault(Function(i) i.Text = "Help"))
+        m_showname = True : url_manual = False : url_input = Nothing
+    End Sub
+
+    <Fact>
+    Public Sub OpeningAPackageListsTheRootAndFillsThePreview()
+        Dim form = Open(NewForm(), Path.Combine(dir, "game.vpk"))
+        Assert.False(IS_ERROR)
+        Assert.Equal({"data", "sce_module", "sce_sys", "eboot.bin"}, Items(form).Select(Function(i) i.Split("|"c)(0)))
+        Assert.Equal("512 bytes", Items(form).Last.Split("|"c)(1))
+        Assert.Equal("Sample Game 01.05", form.FrameBoxImage.TextCenter)
+        Assert.Equal({"US", "SAFE", "GAME"}, {form.FrameBoxImage.TextTopLeft, form.FrameBoxImage.TextBottomLeft, form.FrameBoxImage.TextBottomRight})
+        Using bmp As New Bitmap(form.FrameBoxImage.Width, form.FrameBoxImage.Height)
+            form.FrameBoxImage.DrawToBitmap(bmp, New Rectangle(Point.Empty, bmp.Size))
+            Dim pixel As Color = bmp.GetPixel(bmp.Width \ 2, bmp.Height - 30)
+            Assert.True(pixel.B > 150 AndAlso pixel.R < 90, pixel.ToString)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub OpeningAFolderListsItsTree()
+        Dim form = Open(NewForm(), Path.Combine(dir, "PCSE00123"))
+        Assert.False(IS_ERROR)
+        Assert.Equal(LOADMODE.Folder, LoadVPKMode)
+        Assert.Equal({"PCSE00123", "data", "sce_module", "sce_sys"}, {form.TreeViewDirs.Nodes(0).Text}.Concat(form.TreeViewDirs.Nodes(0).Nodes.Cast(Of TreeNode).Select(Function(n) n.Text)))
+        Assert.Equal("1 Files and 3 Folders", form.ToolStripStatusLabelStatus.Text)
+        Assert.Contains("eboot.bin|512 bytes", Items(form))
+    End Sub
+
+    <Fact>
+    Public Sub AFolderListsItsSubFoldersAndFilesAndGoesBack()
+        Dim form = Open(NewForm(), Path.Combine(dir, "game.vpk"))
+        form.TreeViewDirs.SelectedNode = form.TreeViewDirs.Nodes.Find("PCSE00123/data", True)(0)
+        PumpUntil(Function() Items(form).Length = 3 AndAlso form.m_selthread Is Nothing)
+        Assert.Equal({"...", "sub", "level1.dat"}, Items(form).Select(Function(i) i.Split("|"c)(0)))
+        Assert.Equal("1 Files and 1 Folders", form.ToolStripStatusLabelStatus.Text)
+    End Sub
+
+    <Fact>
+    Public Sub ANonPackageFileIsRefused()
+        Dim notvpk As String = Path.Combine(dir, "readme.vpk")
+        File.WriteAllText(notvpk, "not a zip")
+        Dim form = NewForm()
+        CallPrivate(form, "OpenSource", notvpk)
+        Assert.Equal("This file is not valid\supported!", form.ToolStripStatusLabelStatus.Text)
+        Assert.False(form.ReloadToolStripMenuItem.Enabled)
+    End Sub
+End Class
