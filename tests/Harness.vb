@@ -27,8 +27,9 @@ Public Module Harness
     End Sub
 
     Public Function NewForm() As MainForm
-        m_showconfirmation = False
         Dim form As New MainForm
+        ' The designer checks Display Confirmation, which turns the setting on; the tests answer no dialog.
+        m_showconfirmation = False
         CreateHandles(form)
         Return form
     End Function

@@ -11,7 +11,7 @@ export VPKVIEWER_STUBLOG="${VPKVIEWER_STUBLOG:-$PWD/$out/stubs.log}"
 run=(mono "$out/xunit.console.exe" "$out/VPKViewer.Tests.dll" -noshadow -parallel none "$@")
 if [ -z "$DISPLAY" ]; then run=(xvfb-run -a -s "-screen 0 1280x900x24" "${run[@]}"); fi
 set +e
-"${run[@]}" 2>&1 | grep -v '^SendMessage (' | tee "$out/test.log"
+"${run[@]}" 2>&1 | grep --line-buffered -v '^SendMessage (' | tee "$out/test.log"
 status=${PIPESTATUS[0]}
 summary=$(grep -o 'Total: [0-9]*, Errors: [0-9]*, Failed: [0-9]*' "$out/test.log" | tail -1)
 total=$(echo "$summary" | sed 's/Total: \([0-9]*\).*/\1/'); errors=$(echo "$summary" | sed 's/.*Errors: \([0-9]*\).*/\1/'); failed=$(echo "$summary" | sed 's/.*Failed: \([0-9]*\)/\1/')
