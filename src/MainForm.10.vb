@@ -293,11 +293,22 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub HomepageToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles HomepageToolStripMenuItem.Click
-        Process.Start("https://viewer-home.example")
+        OpenAddress("https://viewer-home.example")
     End Sub
 
     Private Sub DonateToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles DonateToolStripMenuItem.Click
-        Process.Start("https://viewer-home.example/donate")
+        OpenAddress("https://viewer-home.example/donate")
+    End Sub
+
+    ''' <summary>
+    ''' Opens a web address in the browser, as ReadmeForm opens its links; a failure is shown.
+    ''' </summary>
+    Private Sub OpenAddress(address As String)
+        Try
+            Process.Start(address)
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "Confirmation", MessageBoxButtons.OK)
+        End Try
     End Sub
 
     Private Sub AboutToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AboutToolStripMenuItem.Click

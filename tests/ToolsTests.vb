@@ -37,4 +37,51 @@ Public Class ToolsTests
         PumpUntil(Function() form.FrameBoxImage.TextBottomLeft = "UNSAFE" AndAlso form.FileToolStripMenuItem.Enabled)
         Assert.Equal(1, File.ReadAllBytes(Path.Combine(dir, "PCSE00123", "eboot.bin"))(&H80))
     End Sub
+    Private Function Entries(package As String) As Dictionary(Of String, Byte())
+        Dim result As New Dictionary(Of String, Byte())
+        Using zip As ZipFile = ZipFile.Read(package)
+            For Each entry As ZipEntry In zip
+                Using data As New MemoryStream
+                    entry.Extract(data)
+                    result(entry.FileName) = data.ToArray
+                End Using
+            Next
+        End Using
+        Return result
+    End Function
+
+    <Fact>
+    Public Sub ExportWritesEbootAndModulesOfAPackageInAFolder()
+        Dim files = Sample.Content()
+        files("GAME/eboot.bin") = files("eboot.bin") : files.Remove("eboot.bin")
+        files("GAME/sce_sys/param.sfo") = files("sce_sys/param.sfo") : files.Remove("sce_sys/param.sfo")
+        files("GAME/sce_module/libc.suprx") = files("sce_module/libc.suprx") : files.Remove("sce_module/libc.suprx")
+        files("GAME/mai_moe/mai.suprx") = {1, 2, 3}
+        Dim nested As String = Sample.Write(files)
+        Dim form = Open(NewForm(), Path.Combine(nested, "game.vpk"))
+        Dim output As String = Path.Combine(dir, "modules.zip")
+        form.ExportLoaderModules(output)
+        Dim exported = Entries(output)
+        Assert.Equal({"eboot.bin", "mai_moe/mai.suprx", "sce_module/libc.suprx"}, exported.Keys.OrderBy(Function(k) k))
+        Assert.Equal(files("GAME/eboot.bin"), exported("eboot.bin"))
+        Directory.Delete(nested, True)
+    End Sub
+
+    <Fact>
+    Public Sub ImportPutsAnotherEbootIntoThePackageAndTheFolder()
+        Dim modules As String = Path.Combine(dir, "modules.zip")
+        Using zip As New ZipFile
+            zip.AddEntry("eboot.bin", Sample.Eboot(unsafe:=True))
+            zip.Save(modules)
+        End Using
+        For Each source In {Path.Combine(dir, "game.vpk"), Path.Combine(dir, "PCSE00123")}
+            Dim form = Open(NewForm(), source)
+            form.ImportLoaderModules(modules)
+            PumpUntil(Function() form.FrameBoxImage.TextBottomLeft = "UNSAFE" AndAlso form.FileToolStripMenuItem.Enabled)
+        Next
+        Dim package = Entries(Path.Combine(dir, "game.vpk"))
+        Assert.Equal(1, package("eboot.bin")(&H80))
+        Assert.Equal(Sample.Content()("data/level1.dat"), package("data/level1.dat"))
+        Assert.Equal(1, File.ReadAllBytes(Path.Combine(dir, "PCSE00123", "eboot.bin"))(&H80))
+    End Sub
 End Class

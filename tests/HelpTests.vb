@@ -1,0 +1,42 @@
+Imports Microsoft.Win32
+Imports VPK_Viewer
+
+Public Class HelpTests
+    ''' <summary>Closes the first open window of type T once it is shown, from inside its modal loop.</summary>
+    Private Function CloseWhenShown(Of T As Form)(seen As Action(Of T)) As Timer
+        Dim timer As New Timer With {.Interval = 200}
+        AddHandler timer.Tick, Sub()
+                                   Dim shown As T = Application.OpenForms.OfType(Of T).FirstOrDefault()
+                                   If shown Is Nothing Then Return
+                                   timer.Stop()
+                                   seen(shown)
+                                   shown.Close()
+                               End Sub
+        timer.Start()
+        Return timer
+    End Function
+
+    <Fact>
+    Public Sub ReadmeShowsTheTextAndWritesReadmeTxt()
+        Dim readme As String = Path.Combine(Path.GetDirectoryName(Application.ExecutablePath), "Readme.txt")
+        File.Delete(readme)
+        Dim text As String = Nothing
+        CloseWhenShown(Of ReadmeForm)(Sub(f) text = f.RichBoxReadme.Text)
+        NewForm().ReadmeToolStripMenuItem.PerformClick()
+        Assert.Contains("Create VPK File", text)
+        Assert.Equal(text.Replace(vbCr, ""), File.ReadAllText(readme).Replace(vbCr, ""))
+    End Sub
+
+    <Fact>
+    Public Sub AssociateWritesTheVpkClassAndUnAssociateRemovesIt()
+        Dim form = NewForm()
+        form.AssociateToolStripMenuItem.PerformClick()
+        Assert.Equal("VPKViewer_Package", Registry.ClassesRoot.OpenSubKey(".vpk").GetValue(""))
+        Dim command As String = Registry.ClassesRoot.OpenSubKey("VPKViewer_Package\shell\open\command").GetValue("")
+        Assert.StartsWith(Application.ExecutablePath & " ""%l""", command)
+        form.UnAssociateToolStripMenuItem.PerformClick()
+        Assert.Null(Registry.ClassesRoot.OpenSubKey(".vpk"))
+        Assert.Null(Registry.ClassesRoot.OpenSubKey("VPKViewer_Package"))
+        Assert.Contains("SHChangeNotify 0x8000000 0x0", File.ReadAllText(Environment.GetEnvironmentVariable("VPKVIEWER_STUBLOG")))
+    End Sub
+End Class
