@@ -371,8 +371,8 @@ Partial Public Class MainForm
                                     ' any non-ASCII character in criticalcodes becomes "?" before
                                     ' the search.
                                     Dim findcode As Long = Functions.FindByte(buffer, System.Text.Encoding.ASCII.GetBytes(criticalcode))
-                                    ' Only a positive result counts as a hit.
-                                    If findcode > 0 Then
+                                    ' FindByte gives -1 when the code is absent; a hit at offset 0 counts too.
+                                    If findcode >= 0 Then
                                         IS_SUSP = True
                                         IS_SUSP_FILE = entry.FileName
                                         IS_SUSP_FILE_COUNT += 1
@@ -502,7 +502,7 @@ Partial Public Class MainForm
                                 End If
 
                                 Dim findcode As Long = Functions.FindByte(buffer, System.Text.Encoding.ASCII.GetBytes(criticalcode))
-                                If findcode > 0 Then
+                                If findcode >= 0 Then
                                     IS_SUSP = True
                                     IS_SUSP_FILE = _filename
                                     IS_SUSP_FILE_COUNT += 1

@@ -56,4 +56,18 @@ Public Module Harness
     Public Function Items(form As MainForm) As String()
         Return form.ListViewFiles.Items.Cast(Of ListViewItem).Select(Function(i) i.Text & "|" & i.SubItems(1).Text).ToArray
     End Function
+
+    ''' <summary>Closes the first shown window of type T (and title) from inside its modal loop.</summary>
+    Public Function CloseWhenShown(Of T As Form)(seen As Action(Of T), Optional title As String = Nothing) As Timer
+        Dim timer As New Timer With {.Interval = 200}
+        AddHandler timer.Tick, Sub()
+                                   Dim shown As T = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(f) f.Visible AndAlso (title Is Nothing OrElse f.Text = title))
+                                   If shown Is Nothing Then Return
+                                   timer.Stop()
+                                   seen(shown)
+                                   shown.Close()
+                               End Sub
+        timer.Start()
+        Return timer
+    End Function
 End Module

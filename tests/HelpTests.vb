@@ -2,20 +2,6 @@ Imports Microsoft.Win32
 Imports VPK_Viewer
 
 Public Class HelpTests
-    ''' <summary>Closes the first open window of type T once it is shown, from inside its modal loop.</summary>
-    Private Function CloseWhenShown(Of T As Form)(seen As Action(Of T)) As Timer
-        Dim timer As New Timer With {.Interval = 200}
-        AddHandler timer.Tick, Sub()
-                                   Dim shown As T = Application.OpenForms.OfType(Of T).FirstOrDefault()
-                                   If shown Is Nothing Then Return
-                                   timer.Stop()
-                                   seen(shown)
-                                   shown.Close()
-                               End Sub
-        timer.Start()
-        Return timer
-    End Function
-
     <Fact>
     Public Sub ReadmeShowsTheTextAndWritesReadmeTxt()
         Dim readme As String = Path.Combine(Path.GetDirectoryName(Application.ExecutablePath), "Readme.txt")

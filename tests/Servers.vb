@@ -12,7 +12,7 @@ Public Class LocalServer
         probe.Start()
         Port = CType(probe.LocalEndpoint, Net.IPEndPoint).Port
         probe.Stop()
-        process = Process.Start(New ProcessStartInfo("/usr/bin/python3", arguments.Replace("PORT", Port.ToString)) With {.UseShellExecute = False})
+        process = Process.Start(New ProcessStartInfo("/bin/sh", "-c ""exec /usr/bin/python3 " & arguments.Replace("PORT", Port.ToString) & " > /dev/null 2>&1""") With {.UseShellExecute = False})
         Dim watch = Stopwatch.StartNew()
         Do
             Try

@@ -1,0 +1,56 @@
+Imports VPK_Viewer
+
+Public Class FtpTests
+    Implements IDisposable
+
+    Private ReadOnly dir As String = Sample.Write()
+    Private ReadOnly console As String = Path.Combine(dir, "console")
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Directory.Delete(dir, True)
+    End Sub
+
+    ''' <summary>Connects and uploads through the FTP window as a user does, and returns its log.</summary>
+    Private Function Upload(port As Integer, mode As OVERWRITEMODE) As String
+        m_hostip = "127.0.0.1" : m_hostport = port.ToString
+        LogsBuilder.Clear()
+        Using ftp As New FTPForm
+            ftp.Show()
+            ftp.ButtonConnect.PerformClick()
+            ftp.ComboBoxUploadToPath.Text = "data/"
+            If mode = OVERWRITEMODE.All Then ftp.RadioButtonOverwrite.Checked = True Else ftp.RadioButtonOverwriteMismatches.Checked = True
+            ftp.ButtonUpload.PerformClick()
+            Assert.Equal("Uploading complete.", ftp.ToolStripStatusLabelStatus.Text)
+        End Using
+        Return LogsBuilder.ToString
+    End Function
+
+    <Fact>
+    Public Sub UploadsThePackageAndSkipsMatchedFilesTheSecondTime()
+        For Each root In {"ux0:/data", "ur0:/tai", "ur0:/temp"}
+            Directory.CreateDirectory(Path.Combine(console, root))
+        Next
+        Using server As New LocalServer("-m pyftpdlib -i 127.0.0.1 -p PORT -u vita -P vita -w -d " & console)
+            Open(NewForm(), Path.Combine(dir, "game.vpk"))
+            Upload(server.Port, OVERWRITEMODE.All)
+            For Each file In Sample.Content()
+                Assert.Equal(file.Value, IO.File.ReadAllBytes(Path.Combine(console, "ux0:", "data", "PCSE00123", file.Key)))
+            Next
+            Assert.Contains("Skipping existing matched file: /ux0:/data/PCSE00123/eboot.bin", Upload(server.Port, OVERWRITEMODE.Mismatches))
+            Open(NewForm(), Path.Combine(dir, "PCSE00123"))
+            Assert.Contains("Skipping existing matched file: /ux0:/data/PCSE00123/data/sub/level2.dat", Upload(server.Port, OVERWRITEMODE.Mismatches))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AWrongPortShowsTheConnectionError()
+        Open(NewForm(), Path.Combine(dir, "game.vpk"))
+        m_hostip = "127.0.0.1" : m_hostport = "1"
+        Using ftp As New FTPForm
+            ftp.Show()
+            ftp.ButtonConnect.PerformClick()
+            Assert.Contains("refused", ftp.ToolStripStatusLabelStatus.Text.ToLower)
+            Assert.False(ftp.ButtonUpload.Enabled)
+        End Using
+    End Sub
+End Class
