@@ -62,7 +62,7 @@ Public Class JobsTests
 
     <Fact>
     Public Sub ScanReportsSuspiciousCodeAndWarnsInThePreview()
-        Dim form = Open(NewForm(), Path.Combine(Sample.Write(Sample.Content(extra:="..vshIoMount..")), "game.vpk"))
+        Dim form = Open(NewForm(), Path.Combine(Sample.Write(Sample.Content(extra:="..vshIoMount.."), dir), "game.vpk"))
         form.DataScan()
         Assert.True(IS_SUSP)
         Assert.Equal("WARNING: FOUND SUSPECION CODE!", form.FrameBoxImage.Warning)
@@ -147,7 +147,7 @@ Public Class JobsTests
         CallPrivate(form, "LoadParamsBase")
         File.Delete(database)
         Assert.Equal({"MODULE"}, codes.GetValue(Nothing))
-        Open(form, Path.Combine(Sample.Write(files), "game.vpk"))
+        Open(form, Path.Combine(Sample.Write(files, dir), "game.vpk"))
         Assert.Equal("MAITEST", form.FrameBoxImage.TextTopRight)
         Dim details As String = Nothing
         CloseWhenShown(Of Form)(Sub(f) details = f.Controls.OfType(Of TextBox).Single.Text, "Infos")

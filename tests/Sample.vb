@@ -58,10 +58,10 @@ Public Module Sample
         }
     End Function
 
-    ''' <summary>Writes the package and the folder into a new temporary directory; returns it.</summary>
-    Public Function Write(Optional files As Dictionary(Of String, Byte()) = Nothing) As String
+    ''' <summary>Writes the package and the folder into a new directory (of the temporary one, or of parent); returns it.</summary>
+    Public Function Write(Optional files As Dictionary(Of String, Byte()) = Nothing, Optional parent As String = Nothing) As String
         files = If(files, Content())
-        Dim dir As String = Path.Combine(Path.GetTempPath(), "vpktest_" & Guid.NewGuid.ToString("N"))
+        Dim dir As String = Path.Combine(If(parent, Path.GetTempPath()), "vpktest_" & Guid.NewGuid.ToString("N"))
         Using zip As New ZipFile
             For Each f In files
                 zip.AddEntry(f.Key, f.Value)

@@ -57,14 +57,13 @@ Public Class ToolsTests
         files("GAME/sce_sys/param.sfo") = files("sce_sys/param.sfo") : files.Remove("sce_sys/param.sfo")
         files("GAME/sce_module/libc.suprx") = files("sce_module/libc.suprx") : files.Remove("sce_module/libc.suprx")
         files("GAME/mai_moe/mai.suprx") = {1, 2, 3}
-        Dim nested As String = Sample.Write(files)
+        Dim nested As String = Sample.Write(files, dir)
         Dim form = Open(NewForm(), Path.Combine(nested, "game.vpk"))
         Dim output As String = Path.Combine(dir, "modules.zip")
         form.ExportLoaderModules(output)
         Dim exported = Entries(output)
         Assert.Equal({"eboot.bin", "mai_moe/mai.suprx", "sce_module/libc.suprx"}, exported.Keys.OrderBy(Function(k) k))
         Assert.Equal(files("GAME/eboot.bin"), exported("eboot.bin"))
-        Directory.Delete(nested, True)
     End Sub
 
     <Fact>
