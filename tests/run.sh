@@ -5,7 +5,7 @@ set -e
 cd "$(dirname "$0")"
 dotnet build -nologo -v q VPKViewer.Tests.vbproj
 out=bin/Debug/net48
-cp "$HOME/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/"xunit.console.exe* "$out/"
+cp "$HOME/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/"* "$out/"
 . ../stubs/env.sh
 export VPKVIEWER_STUBLOG="${VPKVIEWER_STUBLOG:-$PWD/$out/stubs.log}"
 run=(mono "$out/xunit.console.exe" "$out/VPKViewer.Tests.dll" -noshadow -parallel none "$@")
