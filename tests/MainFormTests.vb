@@ -66,4 +66,23 @@ Public Class MainFormTests
         Assert.Equal("This file is not valid\supported!", form.ToolStripStatusLabelStatus.Text)
         Assert.False(form.ReloadToolStripMenuItem.Enabled)
     End Sub
+    <Fact>
+    Public Sub AViewOptionToggleRedrawsThePreview()
+        Dim form = Open(NewForm(), Path.Combine(dir, "game.vpk"))
+        form.ShowAppNameToolStripMenuItem.PerformClick()
+        form.ShowAppRegionToolStripMenuItem.PerformClick()
+        Assert.Equal({"01.05", ""}, {form.FrameBoxImage.TextCenter, form.FrameBoxImage.TextTopLeft})
+        form.ShowAppNameToolStripMenuItem.PerformClick()
+        form.ShowAppRegionToolStripMenuItem.PerformClick()
+        Assert.Equal({"Sample Game 01.05", "US"}, {form.FrameBoxImage.TextCenter, form.FrameBoxImage.TextTopLeft})
+    End Sub
+
+    <Fact>
+    Public Sub ADroppedFolderLoadsLikeAnArgument()
+        Dim form = NewForm()
+        Dim drop As New DataObject(DataFormats.FileDrop, {Path.Combine(dir, "PCSE00123")})
+        CallPrivate(form, "_DragDrop", form, New DragEventArgs(drop, 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy))
+        PumpUntil(Function() form.TreeViewDirs.Nodes.Count = 1 AndAlso Not form.BackgroundWorkerLoad.IsBusy AndAlso form.FileToolStripMenuItem.Enabled)
+        Assert.Equal(Path.Combine(dir, "PCSE00123"), VPKFolder)
+    End Sub
 End Class
