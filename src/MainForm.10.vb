@@ -164,6 +164,13 @@ Partial Public Class MainForm
         Return name = "eboot.bin" OrElse name.StartsWith("sce_module/") OrElse name.StartsWith("mai_moe/")
     End Function
 
+    Private Shared Function EntryBytes(entry As ZipEntry) As Byte()
+        Using data As New MemoryStream
+            entry.Extract(data)
+            Return data.ToArray
+        End Using
+    End Function
+
     Private Sub ExportLoaderModulesToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ExportLoaderModulesToolStripMenuItem.Click, ButtonExport.Click
         If IS_ERROR Then Exit Sub
         If Not Confirmed("This will export eboot.bin, sce_module and mai_moe to a zip file.", "Export Loader\Modules") Then Exit Sub
@@ -192,11 +199,7 @@ Partial Public Class MainForm
                         For Each entry As ZipEntry In input
                             If entry.IsDirectory OrElse Not entry.FileName.StartsWith(rootdir) Then Continue For
                             Dim relative As String = entry.FileName.Substring(rootdir.Length)
-                            If Not IsLoaderModule(relative) Then Continue For
-                            Using data As New MemoryStream
-                                entry.Extract(data)
-                                output.AddEntry(relative, data.ToArray)
-                            End Using
+                            If IsLoaderModule(relative) Then output.AddEntry(relative, EntryBytes(entry))
                         Next
                     End Using
                 End If
@@ -227,11 +230,8 @@ Partial Public Class MainForm
             Using input As ZipFile = ZipFile.Read(infile)
                 For Each entry As ZipEntry In input
                     If entry.IsDirectory Then Continue For
-                    Using data As New MemoryStream
-                        entry.Extract(data)
-                        names.Add(entry.FileName)
-                        datas.Add(data.ToArray)
-                    End Using
+                    names.Add(entry.FileName)
+                    datas.Add(EntryBytes(entry))
                     LogsBuilder.AppendLine(entry.FileName)
                 Next
             End Using

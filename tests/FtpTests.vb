@@ -1,14 +1,9 @@
 Imports VPK_Viewer
 
 Public Class FtpTests
-    Implements IDisposable
+    Inherits SampleTests
 
-    Private ReadOnly dir As String = Sample.Write()
     Private ReadOnly console As String = Path.Combine(dir, "console")
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Directory.Delete(dir, True)
-    End Sub
 
     ''' <summary>Connects and uploads through the FTP window as a user does, and returns its log.</summary>
     Private Function Upload(port As Integer, mode As OVERWRITEMODE) As String

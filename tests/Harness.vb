@@ -71,3 +71,14 @@ Public Module Harness
         Return timer
     End Function
 End Module
+
+''' <summary>Tests on a fresh sample package and folder, removed afterwards.</summary>
+Public MustInherit Class SampleTests
+    Implements IDisposable
+
+    Protected ReadOnly dir As String = Sample.Write()
+
+    Public Overridable Sub Dispose() Implements IDisposable.Dispose
+        Directory.Delete(dir, True)
+    End Sub
+End Class

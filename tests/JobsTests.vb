@@ -2,13 +2,11 @@ Imports Ionic.Zip
 Imports VPK_Viewer
 
 Public Class JobsTests
-    Implements IDisposable
+    Inherits SampleTests
 
-    Private ReadOnly dir As String = Sample.Write()
-
-    Public Sub Dispose() Implements IDisposable.Dispose
+    Public Overrides Sub Dispose()
         m_savehashes = False : m_fullvpkscan = False
-        Directory.Delete(dir, True)
+        MyBase.Dispose()
     End Sub
 
     Private Function Package() As String

@@ -1,13 +1,7 @@
 Imports VPK_Viewer
 
 Public Class MainFormTests
-    Implements IDisposable
-
-    Private ReadOnly dir As String = Sample.Write()
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Directory.Delete(dir, True)
-    End Sub
+    Inherits SampleTests
 
     <Fact>
     Public Sub StartCreatesTheFormAndReadsTheSettings()

@@ -2,13 +2,7 @@ Imports Ionic.Zip
 Imports VPK_Viewer
 
 Public Class ToolsTests
-    Implements IDisposable
-
-    Private ReadOnly dir As String = Sample.Write()
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Directory.Delete(dir, True)
-    End Sub
+    Inherits SampleTests
 
     Private Function EbootByteInPackage() As Byte
         Using zip As ZipFile = ZipFile.Read(Path.Combine(dir, "game.vpk")), data As New MemoryStream
@@ -17,15 +11,20 @@ Public Class ToolsTests
         End Using
     End Function
 
+    ''' <summary>Waits until the package is loaded again with the given access mode.</summary>
+    Private Sub WaitForReload(form As MainForm, mode As String)
+        PumpUntil(Function() form.FrameBoxImage.TextBottomLeft = mode AndAlso form.FileToolStripMenuItem.Enabled)
+    End Sub
+
     <Fact>
     Public Sub UnsafeAndSafePatchTheEbootInsideThePackage()
         Dim form = Open(NewForm(), Path.Combine(dir, "game.vpk"))
         form.EnableUNSAFEToolStripMenuItem.PerformClick()
-        PumpUntil(Function() form.FrameBoxImage.TextBottomLeft = "UNSAFE" AndAlso form.FileToolStripMenuItem.Enabled)
+        WaitForReload(form, "UNSAFE")
         Assert.Equal(1, EbootByteInPackage())
         Assert.Equal(Color.FromArgb(255, 192, 192).ToArgb, form.ButtonEnablePre.BackColor.ToArgb)
         form.DisableSAFEToolStripMenuItem.PerformClick()
-        PumpUntil(Function() form.FrameBoxImage.TextBottomLeft = "SAFE" AndAlso form.FileToolStripMenuItem.Enabled)
+        WaitForReload(form, "SAFE")
         Assert.Equal(2, EbootByteInPackage())
         Assert.Equal(Color.White.ToArgb, form.ButtonEnablePre.BackColor.ToArgb)
     End Sub
@@ -34,7 +33,7 @@ Public Class ToolsTests
     Public Sub UnsafePatchesTheEbootOfAFolder()
         Dim form = Open(NewForm(), Path.Combine(dir, "PCSE00123"))
         form.EnableUNSAFEToolStripMenuItem.PerformClick()
-        PumpUntil(Function() form.FrameBoxImage.TextBottomLeft = "UNSAFE" AndAlso form.FileToolStripMenuItem.Enabled)
+        WaitForReload(form, "UNSAFE")
         Assert.Equal(1, File.ReadAllBytes(Path.Combine(dir, "PCSE00123", "eboot.bin"))(&H80))
     End Sub
     Private Function Entries(package As String) As Dictionary(Of String, Byte())
@@ -76,7 +75,7 @@ Public Class ToolsTests
         For Each source In {Path.Combine(dir, "game.vpk"), Path.Combine(dir, "PCSE00123")}
             Dim form = Open(NewForm(), source)
             form.ImportLoaderModules(modules)
-            PumpUntil(Function() form.FrameBoxImage.TextBottomLeft = "UNSAFE" AndAlso form.FileToolStripMenuItem.Enabled)
+            WaitForReload(form, "UNSAFE")
         Next
         Dim package = Entries(Path.Combine(dir, "game.vpk"))
         Assert.Equal(1, package("eboot.bin")(&H80))
