@@ -22,7 +22,8 @@ Partial Public Class MainForm
             If savefiles.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                 ' The worker runs off the UI thread while this loop pumps messages. The method
                 ' returns only after the worker ends or the form's handle is gone.
-                _thread = New Threading.Thread(Sub() Me.ExtractSelectedVPKThread(savefiles.FileName, alist))
+                Dim selectedfile As String = Me.ListViewFiles.SelectedItems(0).Tag.ToString
+                _thread = New Threading.Thread(Sub() Me.ExtractSelectedVPKThread(savefiles.FileName, alist, selectedfile))
                 _thread.Name = "ExtractSelectedVPKThread"
                 _thread.Start()
                 Do While Me.IsHandleCreated AndAlso _thread.IsAlive

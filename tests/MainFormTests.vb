@@ -43,12 +43,16 @@ Public Class MainFormTests
     End Sub
 
     <Fact>
-    Public Sub AFolderListsItsSubFoldersAndFilesAndGoesBack()
+    Public Sub AFolderListsItsSubFoldersAndFilesAndFlatViewListsAll()
         Dim form = Open(NewForm(), Path.Combine(dir, "game.vpk"))
         form.TreeViewDirs.SelectedNode = form.TreeViewDirs.Nodes.Find("PCSE00123/data", True)(0)
         PumpUntil(Function() Items(form).Length = 3 AndAlso form.m_selthread Is Nothing)
         Assert.Equal({"...", "sub", "level1.dat"}, Items(form).Select(Function(i) i.Split("|"c)(0)))
         Assert.Equal("1 Files and 1 Folders", form.ToolStripStatusLabelStatus.Text)
+        form.FlatViewFilesFoldersToolStripMenuItem.PerformClick()
+        Assert.Equal(14, Items(form).Length)
+        Assert.Equal("8 Files and 6 Folders", form.ToolStripStatusLabelStatus.Text)
+        Assert.False(form.TreeViewDirs.Enabled)
     End Sub
 
     <Fact>
