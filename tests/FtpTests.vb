@@ -12,6 +12,9 @@ Public Class FtpTests
         Using ftp As New FTPForm
             ftp.Show()
             ftp.ButtonConnect.PerformClick()
+            ftp.ComboBoxRoot.SelectedItem = "ur0:"
+            Assert.Equal({"tai/", "temp/"}, ftp.ComboBoxUploadToPath.Items.Cast(Of String))
+            ftp.ComboBoxRoot.SelectedItem = "ux0:"
             ftp.ComboBoxUploadToPath.Text = "data/"
             If mode = OVERWRITEMODE.All Then ftp.RadioButtonOverwrite.Checked = True Else ftp.RadioButtonOverwriteMismatches.Checked = True
             ftp.ButtonUpload.PerformClick()
