@@ -814,6 +814,18 @@ Module Functions
         My.Computer.Clipboard.SetText(str)
     End Sub
 
+    ''' <summary>
+    ''' Opens a web address in the browser. Mono fails a shell-execute of a web address, so on Unix
+    ''' the desktop's opener (xdg-open) is asked directly.
+    ''' </summary>
+    Public Sub OpenWebAddress(address As String)
+        If Environment.OSVersion.Platform = PlatformID.Unix Then
+            Process.Start("xdg-open", address)
+        Else
+            Process.Start(address)
+        End If
+    End Sub
+
     Public Sub TruncateChildTextAccordingToControlWidth(child As ToolStripStatusLabel, parent As Control, appendEllipsis As Boolean)
         If child.Size.Width > parent.Size.Width Then
             Dim percentage As Decimal = New Decimal(child.Size.Width) / New Decimal(parent.Size.Width)

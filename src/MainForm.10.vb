@@ -305,7 +305,7 @@ Partial Public Class MainForm
     ''' </summary>
     Private Sub OpenAddress(address As String)
         Try
-            Process.Start(address)
+            OpenWebAddress(address)
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Confirmation", MessageBoxButtons.OK)
         End Try

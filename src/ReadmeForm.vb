@@ -21,7 +21,7 @@ Public Class ReadmeForm
         Try
             ' The shell opens the link text with its default handler; failures are shown to the
             ' user, not thrown.
-            Process.Start(e.LinkText)
+            OpenWebAddress(e.LinkText)
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Confirmation", MessageBoxButtons.OK)
         End Try

@@ -14,6 +14,16 @@ Public Class HelpTests
     End Sub
 
     <Fact>
+    Public Sub HomepageAndDonateOpenTheirAddresses()
+        Dim log As String = Environment.GetEnvironmentVariable("VPKVIEWER_STUBLOG")
+        Dim form = NewForm()
+        form.HomepageToolStripMenuItem.PerformClick()
+        form.DonateToolStripMenuItem.PerformClick()
+        PumpUntil(Function() File.Exists(log) AndAlso File.ReadAllText(log).Contains("browser https://viewer-home.example/donate"))
+        Assert.Contains("browser https://viewer-home.example" & vbLf, File.ReadAllText(log))
+    End Sub
+
+    <Fact>
     Public Sub AssociateWritesTheVpkClassAndUnAssociateRemovesIt()
         Dim form = NewForm()
         form.AssociateToolStripMenuItem.PerformClick()
