@@ -124,6 +124,12 @@ Partial Public Class MainForm
                                MessageBoxButtons.YesNo, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button2) = DialogResult.Yes
     End Function
 
+    ''' <summary>Logs a tool's error and shows it, as the other tools do.</summary>
+    Private Sub ReportError(ex As Exception)
+        LogsBuilder.AppendLine(ex.Message).AppendLine()
+        MessageBox.Show(ex.Message, "Confirmation", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+    End Sub
+
     Private Sub DisableSAFEToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles DisableSAFEToolStripMenuItem.Click, ButtonDisablePre.Click
         ChangePremissions(False)
     End Sub
@@ -149,8 +155,7 @@ Partial Public Class MainForm
             End If
             LogsBuilder.AppendLine("Access premissions set to " & mode & ".").AppendLine()
         Catch ex As Exception
-            LogsBuilder.AppendLine(ex.Message).AppendLine()
-            MessageBox.Show(ex.Message, "Confirmation", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            ReportError(ex)
         End Try
         LoadVPK()
     End Sub
@@ -190,8 +195,9 @@ Partial Public Class MainForm
             DeleteFiles({outfile})
             Using output As New ZipFile(outfile)
                 If LoadVPKMode = LOADMODE.Folder Then
-                    For Each name As String In Directory.GetFiles(VPKFolder, "*", SearchOption.AllDirectories)
-                        Dim relative As String = name.Substring(VPKFolder.TrimEnd(Path.DirectorySeparatorChar).Length + 1).Replace(Path.DirectorySeparatorChar, "/")
+                    ' The folder's files as loaded, named from the folder as the create tools name them.
+                    For Each name As String In seacrhfolders.Files.Keys
+                        Dim relative As String = name.Replace(VPKFolder, "").Substring(1).Replace(Path.DirectorySeparatorChar, "/")
                         If IsLoaderModule(relative) Then output.AddEntry(relative, File.ReadAllBytes(name))
                     Next
                 Else
@@ -209,8 +215,7 @@ Partial Public Class MainForm
             LogsBuilder.AppendLine("Done.").AppendLine()
             StatusStripTextUpdate(StatusStripDetails, ToolStripStatusLabelStatus, "Exporting loader\modules complete.")
         Catch ex As Exception
-            LogsBuilder.AppendLine(ex.Message).AppendLine()
-            MessageBox.Show(ex.Message, "Confirmation", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            ReportError(ex)
         End Try
     End Sub
 
@@ -246,8 +251,7 @@ Partial Public Class MainForm
             End If
             LogsBuilder.AppendLine("Done.").AppendLine()
         Catch ex As Exception
-            LogsBuilder.AppendLine(ex.Message).AppendLine()
-            MessageBox.Show(ex.Message, "Confirmation", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            ReportError(ex)
         End Try
         LoadVPK()
     End Sub

@@ -45,12 +45,8 @@ Public Module Harness
     ''' <summary>Opens a package file or folder the way a command-line argument opens it, and waits.</summary>
     Public Function Open(form As MainForm, source As String) As MainForm
         Assert.True(CallPrivate(form, "OpenSource", source))
-        PumpUntil(Function() Not form.BackgroundWorkerLoad.IsBusy AndAlso form.FileToolStripMenuItem.Enabled AndAlso m_selthread(form) Is Nothing)
+        PumpUntil(Function() Not form.BackgroundWorkerLoad.IsBusy AndAlso form.FileToolStripMenuItem.Enabled AndAlso form.m_selthread Is Nothing)
         Return form
-    End Function
-
-    Private Function m_selthread(form As MainForm) As Threading.Thread
-        Return form.m_selthread
     End Function
 
     Public Function Items(form As MainForm) As String()
