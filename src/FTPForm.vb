@@ -176,6 +176,9 @@ Public Class FTPForm
     End Sub
 
     Private Sub FTPStart()
+        ' The connection goes to what the host and port fields show.
+        m_hostip = MaskedTextBoxHost.Text
+        m_hostport = NumericUpDownPort.Value
         IS_FTPERROR = False
         IS_FTPABORTED = False
         RadioButtonOverwrite.Enabled = False
@@ -318,6 +321,9 @@ Public Class FTPForm
             If Not IS_FTPERROR Then
                 If closeafterupload Then
                     Application.Exit()
+                    ' Exit has closed the windows and saved the settings; from this modal window it leaves
+                    ' Mono's main loop running, so the process is ended here.
+                    End
                 End If
             End If
         End If

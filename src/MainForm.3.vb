@@ -52,8 +52,9 @@ Partial Public Class MainForm
         ReadFolder(ListViewFiles, m_backwordpath)
 
         ResizeListView()
-        LabelLoading.Visible = False
         ListViewFiles.EndUpdate()
+        ' Hidden after EndUpdate, so that the list repaints the place the label held.
+        LabelLoading.Visible = False
         ' Clearing the reference marks that no selection load is running.
         m_selthread = Nothing
     End Sub

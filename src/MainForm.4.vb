@@ -16,7 +16,8 @@ Partial Public Class MainForm
             ' cross-thread check being switched off.
             Control.CheckForIllegalCrossThreadCalls = False
             Me.Cursor = Cursors.AppStarting
-            LabelLoading.Invoke(Sub() LabelLoading.Visible = True)
+            ' Invoked on the form, so that the hidden label's window is made on the UI thread.
+            Me.Invoke(Sub() LabelLoading.Visible = True)
             Me.ButtonDetail.Text = "Loading infos..."
             ToolStripStatusLabelStatus.Text = "Loading file..."
             FileToolStripMenuItem.Enabled = False

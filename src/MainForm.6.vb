@@ -353,6 +353,7 @@ Partial Public Class MainForm
                             ' A fresh zeroed 4 MiB buffer is allocated for every entry that gets
                             ' scanned.
                             ReDim buffer(bufferSize - 1)
+                            zipReadOffset = 0
                             readbytes = zIStr.Read(buffer, 0, buffer.Length)
                             Dim zipCurRead As Long = readbytes
                             While readbytes > 0
@@ -370,7 +371,7 @@ Partial Public Class MainForm
                                     ' Each pattern is turned into bytes with ASCII encoding, so
                                     ' any non-ASCII character in criticalcodes becomes "?" before
                                     ' the search.
-                                    Dim findcode As Long = Functions.FindByte(buffer, System.Text.Encoding.ASCII.GetBytes(criticalcode))
+                                    Dim findcode As Long = Functions.FindByte(If(readbytes < buffer.Length, buffer.Take(readbytes).ToArray, buffer), System.Text.Encoding.ASCII.GetBytes(criticalcode))
                                     ' FindByte gives -1 when the code is absent; a hit at offset 0 counts too.
                                     If findcode >= 0 Then
                                         IS_SUSP = True
@@ -429,8 +430,8 @@ Partial Public Class MainForm
                                     msgok += 1
                                 End If
 
-                                readbytes = zIStr.Read(buffer, 0, buffer.Length)
                                 zipReadOffset += readbytes
+                                readbytes = zIStr.Read(buffer, 0, buffer.Length)
                                 zipCurRead += readbytes
                             End While
 
@@ -501,7 +502,7 @@ Partial Public Class MainForm
                                     Throw New Exception("Operation aborted.")
                                 End If
 
-                                Dim findcode As Long = Functions.FindByte(buffer, System.Text.Encoding.ASCII.GetBytes(criticalcode))
+                                Dim findcode As Long = Functions.FindByte(If(readbytes < buffer.Length, buffer.Take(readbytes).ToArray, buffer), System.Text.Encoding.ASCII.GetBytes(criticalcode))
                                 If findcode >= 0 Then
                                     IS_SUSP = True
                                     IS_SUSP_FILE = _filename
@@ -550,8 +551,8 @@ Partial Public Class MainForm
                             End If
 
                             'repeat read operation and write. Update the total bytes read and those currently read
-                            readbytes = zStr.Read(buffer, 0, buffer.Length)
                             zipReadOffset += readbytes
+                            readbytes = zStr.Read(buffer, 0, buffer.Length)
                             zipCurRead += readbytes
 
                         End While

@@ -49,12 +49,12 @@ Partial Public Class MainForm
                 End If
                 indx += 1
             Next
+            ListViewFiles.EndUpdate()
 
             ' VB converts the counts to text for Replace. With 12 files and a folder count of 4,
             ' the status reads "12 Files and 3 Folders".
             StatusStripTextUpdate(StatusStripDetails, ToolStripStatusLabelStatus, "F% Files and D% Folders".Replace("F%", VpkCabinetFilesCount).Replace("D%", VpkCabinetFoldersCount - 1))
             Application.DoEvents()
-            ListViewFiles.EndUpdate()
         Else
             If TreeViewDirs.Nodes.Count > 0 Then
                 ListViewFiles.BeginUpdate()
@@ -148,10 +148,9 @@ Partial Public Class MainForm
                         End If
                     Next
 
+                    ListViewFiles.EndUpdate()
                     StatusStripTextUpdate(StatusStripDetails, ToolStripStatusLabelStatus, "F% Files and D% Folders".Replace("F%", f).Replace("D%", d))
                     Application.DoEvents()
-
-                    ListViewFiles.EndUpdate()
                 End If
         End Select
 
@@ -332,10 +331,9 @@ Partial Public Class MainForm
                         End If
                     Next
 
+                    ListViewFiles.EndUpdate()
                     StatusStripTextUpdate(StatusStripDetails, ToolStripStatusLabelStatus, "F% Files and D% Folders".Replace("F%", f).Replace("D%", d))
                     Application.DoEvents()
-
-                    ListViewFiles.EndUpdate()
                 End If
         End Select
 

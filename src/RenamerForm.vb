@@ -284,6 +284,8 @@ Public Class RenamerForm
 
         ' These are the characters Windows forbids in file names, plus NUL.
         Dim weirdstrings() As String = New String() {"\", "/", "|", ":", "*", Chr(34), "<", ">", "?", vbNullChar}
+        ' Visual Basic's Replace gives Nothing for an empty text, so an empty name is returned as it is.
+        If str = "" Then Return str
 
         If replacewith.Contains("|") Or replacewith.Contains(">") Then
 

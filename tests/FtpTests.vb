@@ -5,12 +5,13 @@ Public Class FtpTests
 
     Private ReadOnly console As String = Path.Combine(dir, "console")
 
-    ''' <summary>Connects and uploads through the FTP window as a user does, and returns its log.</summary>
+    ''' <summary>Connects and uploads through the FTP window as a user does, with the port typed in its field, and returns its log.</summary>
     Private Function Upload(port As Integer, mode As OVERWRITEMODE) As String
-        m_hostip = "127.0.0.1" : m_hostport = port.ToString
+        m_hostip = "127.0.0.1" : m_hostport = "1"
         LogsBuilder.Clear()
         Using ftp As New FTPForm
             ftp.Show()
+            ftp.NumericUpDownPort.Value = port
             ftp.ButtonConnect.PerformClick()
             ftp.ComboBoxRoot.SelectedItem = "ur0:"
             Assert.Equal({"tai/", "temp/"}, ftp.ComboBoxUploadToPath.Items.Cast(Of String))

@@ -34,6 +34,18 @@ Public Module Harness
         Return form
     End Function
 
+    ''' <summary>
+    ''' Shows the form as the program does, but without MainForm_Load, whose self-check would read the test runner:
+    ''' the windows of controls hidden at the start are then made by the program, as in a user's run.
+    ''' </summary>
+    Public Function ShownForm() As MainForm
+        Dim form As New MainForm
+        m_showconfirmation = False
+        RemoveHandler form.Load, DirectCast([Delegate].CreateDelegate(GetType(EventHandler), form, "MainForm_Load"), EventHandler)
+        form.Show()
+        Return form
+    End Function
+
     ''' <summary>Hidden controls get their window handles as shown ones do, so their events run.</summary>
     Private Sub CreateHandles(control As Control)
         Dim handle As IntPtr = control.Handle

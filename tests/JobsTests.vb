@@ -71,6 +71,22 @@ Public Class JobsTests
     End Sub
 
     <Fact>
+    Public Sub ScanReportsEachCodeOnceAtItsOffsetInTheFile()
+        ' eboot.bin is 6 MiB, read in two parts, with a code at 0x500000; libc.suprx, scanned after it, has one at 3.
+        Dim files = Sample.Content(extra:=New String("."c, &H500000 - 512) & "vshIoMount" & New String("."c, &H100000 - 10))
+        files("sce_module/libc.suprx") = Text.Encoding.ASCII.GetBytes("abcvshIoMount")
+        Dim written As String = Sample.Write(files, dir)
+        m_fullvpkscan = True
+        For Each source In {Path.Combine(written, "game.vpk"), Path.Combine(written, "PCSE00123")}
+            Open(NewForm(), source).DataScan()
+            Dim logs As String = LogsBuilder.ToString
+            Assert.Equal(2, logs.Split({"Found suspicion code in this file:"}, StringSplitOptions.None).Length - 1)
+            Assert.Contains("0000500000" & vbTab, logs)
+            Assert.Contains("0000000003" & vbTab, logs)
+        Next
+    End Sub
+
+    <Fact>
     Public Sub HashWritesOneSfvLinePerFileWithItsCrc32()
         m_savehashes = True
         Dim form = Open(NewForm(), Package())
@@ -114,6 +130,22 @@ Public Class JobsTests
         End Using
         Assert.Equal(Path.Combine(dir, "SAMPLE_GAME_PCSE00123_USA_01.05.VPK"), VPKFile)
         Assert.True(File.Exists(VPKFile))
+    End Sub
+
+    <Fact>
+    Public Sub AProfileTypedKeyByKeyRenamesTheFolder()
+        Open(NewForm(), Path.Combine(dir, "PCSE00123"))
+        Using renamer As New RenamerForm
+            renamer.Show()
+            renamer.ComboBoxCase.SelectedIndex = 0
+            renamer.ComboBoxFormatProfile.Text = ""
+            For Each key As Char In "%ID% %NAME%"
+                renamer.ComboBoxFormatProfile.Text &= key
+            Next
+            Assert.Equal("PCSE00123_Sample_Game", renamer.TextBoxNewName.Text)
+            renamer.ButtonRename.PerformClick()
+        End Using
+        Assert.True(Directory.Exists(Path.Combine(dir, "PCSE00123_Sample_Game", "data")))
     End Sub
 
     <Fact>

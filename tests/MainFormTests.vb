@@ -56,6 +56,25 @@ Public Class MainFormTests
     End Sub
 
     <Fact>
+    Public Sub ReloadLoadsThePackageAgainEachTime()
+        Dim form = Open(ShownForm(), Path.Combine(dir, "game.vpk"))
+        For reload As Integer = 1 To 6
+            form.ReloadToolStripMenuItem.PerformClick()
+            PumpUntil(Function() Not form.BackgroundWorkerLoad.IsBusy AndAlso form.m_selthread Is Nothing AndAlso Items(form).Length = 4, 10)
+            Assert.Equal("Sample Game 01.05", form.Text)
+        Next
+        form.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub BrowseShowsThePackageInExplorer()
+        Dim form = Open(NewForm(), Path.Combine(dir, "game.vpk"))
+        form.BrowseLocationToolStripMenuItem.PerformClick()
+        Dim log As String = Environment.GetEnvironmentVariable("VPKVIEWER_STUBLOG")
+        PumpUntil(Function() File.Exists(log) AndAlso File.ReadAllText(log).Contains("explorer /select," & VPKFile & vbLf))
+    End Sub
+
+    <Fact>
     Public Sub ANonPackageFileIsRefused()
         Dim notvpk As String = Path.Combine(dir, "readme.vpk")
         File.WriteAllText(notvpk, "not a zip")
