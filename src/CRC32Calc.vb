@@ -41,7 +41,7 @@ Friend Class CRC32Calc
             ' Errors come back as text rather than as an exception. An empty file gives "Zero File
             ' Size!" and any failure gives the exception message, so callers must tell these apart
             ' from an eight-digit hex result.
-            If fs.Length < 1 Then Return "Zero File Size!"
+            If fs.Length < 1 Then fs.Close() : Return "Zero File Size!"
             m_isbusy = True
 
             Dim i As Integer

@@ -139,7 +139,8 @@ Public Class CfgFile
                         ' AddComment.
                         If Not sLine = "" AndAlso sLine.Length > 1 AndAlso Not sLine.StartsWith("#") AndAlso sLine.Contains("=") Then
                             Dim ParsedKeyName As String = sLine.Split("=")(0).Trim
-                            Dim ParsedKeyValue As String = sLine.Split("=")(1).Trim
+                            ' The value is everything after the first "=", so it may hold "=" itself.
+                            Dim ParsedKeyValue As String = sLine.Substring(sLine.IndexOf("=") + 1).Trim
                             ' When a key appears more than once, the first occurrence wins. This
                             ' also holds when Load runs again on a list that is already filled.
                             If Not FoundKeyName(ParsedKeyName) Then
@@ -351,11 +352,12 @@ Public Class CfgFile
             If Not _point.ToString.Contains("-") Then
                 ' Written as "XxY", so (100, 50) becomes "100x50", matching the "x" split in
                 ' GetMyAppLocation.
-                _cfgList.Add(New CFGStructure With {.Name = "Location", .Value = "{X}x{Y}".Replace("{X}", _point.X).Replace("{Y}", _point.Y)})
-                _cfgList.Add(New CFGStructure With {.Name = "Size", .Value = "{W}x{H}".Replace("{W}", _size.Width).Replace("{H}", _size.Height)})
+                ' SetKeyValue replaces a Location or Size key that the loaded file already held.
+                SetKeyValue("Location", "{X}x{Y}".Replace("{X}", _point.X).Replace("{Y}", _point.Y))
+                SetKeyValue("Size", "{W}x{H}".Replace("{W}", _size.Width).Replace("{H}", _size.Height))
             Else
-                _cfgList.Add(New CFGStructure With {.Name = "Location", .Value = "Maximized"})
-                _cfgList.Add(New CFGStructure With {.Name = "Size", .Value = "Maximized"})
+                SetKeyValue("Location", "Maximized")
+                SetKeyValue("Size", "Maximized")
             End If
         End If
     End Sub

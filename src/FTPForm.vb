@@ -52,10 +52,10 @@ Public Class FTPForm
     Private Sub UpdateProgress(ByVal currentsize As Long, ByVal totalsize As Long, ByVal sw As System.Diagnostics.Stopwatch)
         'Speed Calculations
         If sw.ElapsedMilliseconds > 0 Then
-            ' Bytes per millisecond times 1024. For example, 2,048,000 bytes in 2000 ms gives 1024
-            ' * 1024 = 1,048,576. Before the first millisecond has passed, Speed keeps its
+            ' Bytes per millisecond times 1000. For example, 2,048,000 bytes in 2000 ms gives 1024
+            ' * 1000 = 1,024,000. Before the first millisecond has passed, Speed keeps its
             ' previous value.
-            Speed = Functions.RoundBytes(CLng(currentsize / sw.ElapsedMilliseconds * 1024)) & "/s"
+            Speed = Functions.RoundBytes(CLng(currentsize / sw.ElapsedMilliseconds * 1000)) & "/s"
         End If
         Uploaded = "( " & Functions.RoundBytes(currentsize) & " / " & Functions.FormatSize(totalsize) & " )"
         Percentage = Format(fsizepluser / fsize, "#0%")
@@ -237,7 +237,7 @@ Public Class FTPForm
                 LogsBuilder.AppendLine("Connected.")
                 ' ur0: is added only when its listing returns more than one entry.
                 If ftpFluent.GetListing("/ur0:/").Length > 1 Then
-                    ComboBoxRoot.Items.Add("ur0:")
+                    ComboBoxRoot.Invoke(Sub() ComboBoxRoot.Items.Add("ur0:"))
                 End If
                 Dim dlist As New ArrayList()
                 Dim flist As New ArrayList()
@@ -300,9 +300,9 @@ Public Class FTPForm
 
         While Me.IsHandleCreated AndAlso _thread.IsAlive
             ' Ob is the stream from the most recent OpenWrite. Disposing it breaks the transfer
-            ' before the thread is aborted.
+            ' before the thread is aborted; before the first file there is no stream yet.
             If IS_FTPABORTED Then
-                Ob.Dispose()
+                If Ob IsNot Nothing Then Ob.Dispose()
                 _thread.Abort()
             End If
             Application.DoEvents()
@@ -410,10 +410,12 @@ Public Class FTPForm
                     End Using
                 End If
             Next
-            ButtonConnect.Enabled = True
-            ButtonUpload.Enabled = False
-            ComboBoxUploadToPath.Enabled = False
-            ComboBoxRoot.Enabled = False
+            Me.Invoke(Sub()
+                          ButtonConnect.Enabled = True
+                          ButtonUpload.Enabled = False
+                          ComboBoxUploadToPath.Enabled = False
+                          ComboBoxRoot.Enabled = False
+                      End Sub)
             UpdateText("Uploading complete.")
             LogsBuilder.AppendLine("Uploading complete.")
             ftpFluent.Disconnect()

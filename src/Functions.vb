@@ -155,7 +155,8 @@ Module Functions
         Else
             ' Find matches node keys, not text, and searchall also searches child nodes.
             Dim t As TreeNode() = treeview.Nodes.Find(findstr, searchall)
-            If Not t Is Nothing Then
+            ' Find gives an empty array, never Nothing, when no node has the key.
+            If t.Length > 0 Then
                 treeview.SelectedNode = t(0)
             End If
         End If
@@ -188,11 +189,12 @@ Module Functions
             Dim bmp As Bitmap
             Dim hIcon As IntPtr
 
+            ' The copy is made while the stream is open, since the image reads its data from it.
             Using ms As MemoryStream = New MemoryStream(ImageBytes)
                 img = Image.FromStream(ms)
+                bmp = New Bitmap(img)
             End Using
 
-            bmp = New Bitmap(img)
             hIcon = bmp.GetHicon()
             ico = Icon.FromHandle(hIcon)
 
@@ -237,7 +239,7 @@ Module Functions
         If Not Image Is Nothing Then
             Dim oStream As New MemoryStream
             Image.Save(oStream, Image.RawFormat)
-            ImageBytes = oStream.GetBuffer
+            ImageBytes = oStream.ToArray
         End If
 
         Return ImageBytes
@@ -528,9 +530,9 @@ Module Functions
                 Return startIndex
             End If
 
-            ' A started match covers at least its first byte, so the search always moves forward
-            ' by one or more and the loop ends.
-            startIndex = Array.IndexOf(src, findvalue(0), startIndex + foundCount)
+            ' The next try starts one byte further on, so a match that begins inside this partial
+            ' one is still found, and the loop ends.
+            startIndex = Array.IndexOf(src, findvalue(0), startIndex + 1)
         End While
 
         Return -1
@@ -599,7 +601,9 @@ Module Functions
             Dim bytesRead As Integer = fs.Read(chunk, 0, buffersize) ' Read the first chunk of data
             Dim starts As Long = 0
             While bytesRead > 0 ' Loop through the file until the end
-                rezult = ProcessChunk(chunk, CInt(starts), findbytes)
+                ' Only the bytes of this read are searched; a hit is turned into its offset in the file.
+                rezult = ProcessChunk(chunk, bytesRead, findbytes)
+                If rezult <> -1 Then rezult += Position + starts
                 bytesRead = fs.Read(chunk, 0, buffersize)
                 starts += buffersize
                 ' The flag is checked only after the next read, so a match still costs one more
@@ -618,11 +622,12 @@ Module Functions
     End Function
 
     Public Function FindByte(src As Byte(), findvalue As Byte(), bytesRead As Long) As Long
-        ' findvalue must hold at least one byte, since an empty pattern throws here.
-        Dim startIndex As Integer = Array.IndexOf(src, findvalue(0))
+        ' findvalue must hold at least one byte, since an empty pattern throws here. Only the first
+        ' bytesRead bytes of src are searched.
+        Dim startIndex As Integer = Array.IndexOf(src, findvalue(0), 0, CInt(bytesRead))
 
         While startIndex <> -1
-            If src.Length - startIndex < findvalue.Length Then
+            If bytesRead - startIndex < findvalue.Length Then
                 Exit While
             End If
 
@@ -641,7 +646,7 @@ Module Functions
                 Return startIndex
             End If
 
-            startIndex = Array.IndexOf(src, findvalue(0), startIndex + foundCount)
+            startIndex = Array.IndexOf(src, findvalue(0), startIndex + 1, CInt(bytesRead) - startIndex - 1)
         End While
 
         Return -1

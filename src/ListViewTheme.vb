@@ -19,9 +19,9 @@ Public Class ListViewTheme
 
     Public Shared Sub SetTheme(ByVal listctrl As Object)
         Try
-            ' Only the first character of the OS version string is compared, so the theme is
-            ' set only when that digit is 6 or more.
-            If Val(My.Computer.Info.OSVersion.Substring(0, 1)) >= 6 Then
+            ' The major number of the OS version string is compared, so the theme is set from
+            ' version 6 on, 10 included.
+            If Val(My.Computer.Info.OSVersion) >= 6 Then
                 ' The argument is late-bound, so any object with a Handle property is
                 ' accepted.
                 SetWindowTheme(listctrl.Handle, "explorer", Nothing)

@@ -62,7 +62,8 @@ Partial Public Class MainForm
                 compsize = Nothing : decompsize = Nothing
 
                 Dim _infilestream As FileStream, _infilesize As Long
-                _infilestream = File.OpenRead(infile) : _infilesize = _infilestream.Length
+                ' The stream only gives the size, so it is closed at once, before the archive is read.
+                _infilestream = File.OpenRead(infile) : _infilesize = _infilestream.Length : _infilestream.Dispose()
 
                 Using _zip As ZipFile = New ZipFile(infile)
 
@@ -90,9 +91,8 @@ Partial Public Class MainForm
 
                 End Using
 
-                _infilestream.Dispose()
-
-                Dim BigListOfVpkPaths As New ArrayList
+                ' The root is listed even when every file sits at the top of the archive.
+                Dim BigListOfVpkPaths As New ArrayList From {rootname}
                 For Each diry In BigListOfFilesDirectories
                     Dim _FullPath As String = diry.Replace(Path.DirectorySeparatorChar, "/")
                     If _FullPath <> "" Then
@@ -125,11 +125,11 @@ Partial Public Class MainForm
                     VpkCabinet.Add(New VPKArchive(_RealFolderPath, _name, vpkpath, VPKArchive.DataType.Folder, 0))
                     VpkCabinetFoldersCount += 1
                     Dim _size As Long = 0
-                    ' A folder's size is the sum of every entry whose full path contains the
-                    ' folder's name anywhere, not only entries directly under it. The root name
-                    ' appears in every full path, so the root entry totals the whole package.
+                    ' A folder's size is the sum of every entry under the folder's path, in
+                    ' sub-folders too. Every full path starts with the root, so the root entry
+                    ' totals the whole package.
                     For Each tosearch As VPKArchive In TmpVpkCabinet
-                        If tosearch.FullPath.Contains(_name) Then _size += tosearch.Size
+                        If tosearch.FullPath.StartsWith(vpkpath & "/") Then _size += tosearch.Size
                     Next
                     ListBuilder.Append(vpkpath).Append(vbTab).Append(RoundBytes(_size)).AppendLine()
                     ' The folder entry was added just above, so the last item in the list is the
@@ -153,7 +153,7 @@ Partial Public Class MainForm
                         Dim _name As String = Path.GetFileName(fnamep).Replace(Path.DirectorySeparatorChar, "/")
                         VpkCabinet.Add(New VPKArchive(_RealFolderPath, _name, String.Concat(rootname, "/", fnamep), VPKArchive.DataType.File, _rawsize))
                         VpkCabinetFilesCount += 1
-                        ListBuilder.Append(String.Concat(rootname, "/", _FullPath)).Append(vbTab).Append(RoundBytes(_rawsize)).AppendLine()
+                        ListBuilder.Append(String.Concat(rootname, "/", fnamep)).Append(vbTab).Append(RoundBytes(_rawsize)).AppendLine()
                         ' The status text is refreshed about every sixth file, with the first
                         ' refresh on the seventh. This keeps the UI responsive without redrawing
                         ' on every file.
@@ -219,6 +219,7 @@ Partial Public Class MainForm
 
                 Dim BigListOfFilesDirectories As New ArrayList, BigListOfFilesPaths As New ArrayList, TmpVpkCabinet As New List(Of VPKArchive)
 
+                ListBuilder = New Text.StringBuilder
                 seacrhfolders = New SearchInsideFolders(infile, True)
                 seacrhfolders.Search()
                 ' A result with fewer than two entries is treated as an empty folder and reported
@@ -287,8 +288,10 @@ Partial Public Class MainForm
                         VpkCabinet.Add(New VPKArchive(_RealFolderPath, _name, vpkpath, VPKArchive.DataType.Folder, 0))
                         VpkCabinetFoldersCount += 1
                         Dim _size As Long = 0
+                        ' Full paths here hold the folder's own separators after the root, so they
+                        ' are put in the folders' form before the comparison.
                         For Each tosearch As VPKArchive In TmpVpkCabinet
-                            If tosearch.FullPath.Contains(_name) Then _size += tosearch.Size
+                            If tosearch.FullPath.Replace(Path.DirectorySeparatorChar, "/").Replace("//", "/").StartsWith(vpkpath & "/") Then _size += tosearch.Size
                         Next
                         ListBuilder.Append(vpkpath).Append(vbTab).Append(RoundBytes(_size)).AppendLine()
                         VpkCabinet(VpkCabinet.Count - 1).Size = _size
@@ -307,7 +310,7 @@ Partial Public Class MainForm
                         Dim _name As String = Path.GetFileName(fnamep).Replace(Path.DirectorySeparatorChar, "/")
                         VpkCabinet.Add(New VPKArchive(_RealFolderPath, _name, String.Concat(rootname, "/", fnamep), VPKArchive.DataType.File, _rawsize))
                         VpkCabinetFilesCount += 1
-                        ListBuilder.Append(String.Concat(rootname, "/", _FullPath)).Append(vbTab).Append(RoundBytes(_rawsize)).AppendLine()
+                        ListBuilder.Append(String.Concat(rootname, "/", fnamep)).Append(vbTab).Append(RoundBytes(_rawsize)).AppendLine()
                         If hasher > 5 Then
                             StatusStripTextUpdate(StatusStripDetails, ToolStripStatusLabelStatus, "(#) Loading files...".Replace("#", VpkCabinetFilesCount))
                             Application.DoEvents()

@@ -15,15 +15,18 @@ Partial Public Class MainForm
             ' DoWork runs on a worker thread, and the direct control writes below depend on this
             ' cross-thread check being switched off.
             Control.CheckForIllegalCrossThreadCalls = False
-            Me.Cursor = Cursors.AppStarting
-            ' Invoked on the form, so that the hidden label's window is made on the UI thread.
-            Me.Invoke(Sub() LabelLoading.Visible = True)
-            Me.ButtonDetail.Text = "Loading infos..."
-            ToolStripStatusLabelStatus.Text = "Loading file..."
-            FileToolStripMenuItem.Enabled = False
-            ToolsToolStripMenuItem.Enabled = False
-            ButtonOpenFile.Enabled = False
-            ButtonOpenFolder.Enabled = False
+            ' Invoked on the form, so that these controls, the hidden label's window among them, are
+            ' changed on the UI thread.
+            Me.Invoke(Sub()
+                          Me.Cursor = Cursors.AppStarting
+                          LabelLoading.Visible = True
+                          Me.ButtonDetail.Text = "Loading infos..."
+                          ToolStripStatusLabelStatus.Text = "Loading file..."
+                          FileToolStripMenuItem.Enabled = False
+                          ToolsToolStripMenuItem.Enabled = False
+                          ButtonOpenFile.Enabled = False
+                          ButtonOpenFolder.Enabled = False
+                      End Sub)
 
             Application.DoEvents()
             '=========================================================================================================
@@ -492,7 +495,7 @@ Partial Public Class MainForm
         End If
         If IO.Directory.Exists(VPKFolder) Then
             If BackgroundWorkerLoad.IsBusy = False Then
-                EnableCtrls(True)
+                EnableCtrls(False)
                 BackgroundWorkerLoad.RunWorkerAsync()
             End If
         End If

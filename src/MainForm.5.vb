@@ -114,6 +114,7 @@ Partial Public Class MainForm
                                Optional ByVal comment As String = Nothing,
                                Optional ByVal compressionlevel As Ionic.Zlib.CompressionLevel = Ionic.Zlib.CompressionLevel.Default)
         Using zip As ZipFile = ZipFile.Read(infile)
+            zip.CompressionLevel = compressionlevel
             zip.UpdateEntry(dataname, newdatabyte)
             If comment IsNot Nothing Then
                 zip.Comment = comment
@@ -125,7 +126,7 @@ Partial Public Class MainForm
     Private Function ReadCommentFromVPK(ByVal infile As String) As String
         Try
             Dim comment As String
-            Using zip As ZipFile = New ZipFile(Publicers.VPKFile)
+            Using zip As ZipFile = New ZipFile(infile)
                 comment = zip.Comment
             End Using
             Return comment
@@ -332,11 +333,16 @@ Partial Public Class MainForm
         EnableCtrls(False)
         Me.Cursor = Cursors.AppStarting
         Application.DoEvents()
-        If Publicers.CreateVpkMode = Publicers.CREATEMODE.Full Then
-            CreateVPKFull()
-        Else
-            CreateVPKInstaller()
-        End If
+        Try
+            If Publicers.CreateVpkMode = Publicers.CREATEMODE.Full Then
+                CreateVPKFull()
+            Else
+                CreateVPKInstaller()
+            End If
+        Catch ex As Exception
+            ' An abort raised while waiting for the worker ends here, so the controls are enabled again.
+            StatusStripTextUpdate(StatusStripDetails, ToolStripStatusLabelStatus, ex.Message)
+        End Try
         EnableCtrls(True)
         Me.Cursor = Cursors.Default
         Application.DoEvents()
@@ -366,8 +372,11 @@ Partial Public Class MainForm
 
     Private Sub BackgroundWorkerUpdateChecker_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorkerUpdateChecker.DoWork
         Control.CheckForIllegalCrossThreadCalls = False
-        CheckForGameUpdatesToolStripMenuItem.Enabled = False
-        ButtonCheck4Updates.Enabled = False
+        ' The buttons belong to the UI thread, so they are changed there.
+        Me.Invoke(Sub()
+                      CheckForGameUpdatesToolStripMenuItem.Enabled = False
+                      ButtonCheck4Updates.Enabled = False
+                  End Sub)
         Dim mID As Integer = 0
         UpdateChecker_Msg = Nothing
         UpdateChecker_MsgLink = Nothing
@@ -491,7 +500,7 @@ Partial Public Class MainForm
                 Publicers.LogsBuilder.AppendLine("No game\update were found!").AppendLine()
             End If
         End Try
-        CheckForGameUpdatesToolStripMenuItem.Enabled = True
+        Me.Invoke(Sub() CheckForGameUpdatesToolStripMenuItem.Enabled = True)
     End Sub
 
     Private Sub BackgroundWorkerUpdateChecker_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorkerUpdateChecker.RunWorkerCompleted

@@ -184,7 +184,12 @@ Partial Public Class MainForm
         Me.VPKsCompressionToolStripMenuItem.Enabled = False
         Application.DoEvents()
 
-        Me.DataScan()
+        Try
+            Me.DataScan()
+        Catch ex As Exception
+            ' An abort raised while waiting for the worker ends here, so the controls are enabled again.
+            StatusStripTextUpdate(Me.StatusStripDetails, Me.ToolStripStatusLabelStatus, ex.Message)
+        End Try
 
         Me.EnableCtrls(True)
 
@@ -221,7 +226,12 @@ Partial Public Class MainForm
 
         Me.EnableCtrls(False)
 
-        Me.CRC32Hasher()
+        Try
+            Me.CRC32Hasher()
+        Catch ex As Exception
+            ' An abort raised while waiting for the worker ends here, so the controls are enabled again.
+            StatusStripTextUpdate(Me.StatusStripDetails, Me.ToolStripStatusLabelStatus, ex.Message)
+        End Try
 
         Me.EnableCtrls(True)
 

@@ -280,7 +280,12 @@ SkipToNextFileEntry:
         Dim abool As Boolean = GetSelectedItems(alist)
 
         If abool Then
-            ExtractSelectedVPK(alist)
+            Try
+                ExtractSelectedVPK(alist)
+            Catch ex As Exception
+                ' An abort raised while waiting for the worker ends here, so the controls are enabled again.
+                StatusStripTextUpdate(StatusStripDetails, ToolStripStatusLabelStatus, ex.Message)
+            End Try
         Else
             MessageBox.Show("No files were found in the selected folder!", "Confirmation", MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End If
@@ -299,11 +304,12 @@ SkipToNextFileEntry:
             ' SubItems(1).Tag holds "Folder" for folders and the byte size for files.
             If selfile.SubItems(1).Tag <> "Folder" Then
                 valid = True
-                ' Keys drop everything up to the first "/". Dictionary.Add throws
-                ' ArgumentException on a repeated key, for example a file selected both on its own
-                ' and through its folder.
-                alist.Add(selfile.Tag.ToString.Substring(selfile.Tag.ToString.IndexOf("/") + 1), DataType.File)
-                overall_sel_size += selfile.SubItems(1).Tag
+                ' Keys drop everything up to the first "/". A file selected both on its own and
+                ' through its folder is taken, and counted, once.
+                If Not alist.ContainsKey(selfile.Tag.ToString.Substring(selfile.Tag.ToString.IndexOf("/") + 1)) Then
+                    alist.Add(selfile.Tag.ToString.Substring(selfile.Tag.ToString.IndexOf("/") + 1), DataType.File)
+                    overall_sel_size += selfile.SubItems(1).Tag
+                End If
             Else
                 Dim count As Integer = 0
                 Dim avpk As VPKArchive = VpkCabinet.Find(Function(vpk) vpk.FullPath = selfile.Tag.ToString)
@@ -312,7 +318,8 @@ SkipToNextFileEntry:
                         ' count > 0 means the first element of VpkCabinet is never added.
                         ' Appending "/" to the prefix keeps folder "a/b" from taking "a/bc/x".
                         If count > 0 AndAlso _
-                           (fentry.Type = VPKArchive.DataType.File) AndAlso fentry.FullPath.StartsWith(selfile.Tag.ToString + "/") Then
+                           (fentry.Type = VPKArchive.DataType.File) AndAlso fentry.FullPath.StartsWith(selfile.Tag.ToString + "/") AndAlso
+                           Not alist.ContainsKey(fentry.FullPath.Substring(fentry.FullPath.IndexOf("/") + 1)) Then
                             alist.Add(fentry.FullPath.Substring(fentry.FullPath.IndexOf("/") + 1), DataType.File)
                             overall_sel_size += fentry.Size
                             valid = True

@@ -413,7 +413,12 @@ Partial Public Class MainForm
         ' thread to end.
         Call EnableCtrls(False)
         Me.Cursor = Cursors.AppStarting
-        Call Me.ExtractVPK()
+        Try
+            Call Me.ExtractVPK()
+        Catch ex As Exception
+            ' An abort raised while waiting for the worker ends here, so the controls are enabled again.
+            StatusStripTextUpdate(StatusStripDetails, ToolStripStatusLabelStatus, ex.Message)
+        End Try
         Me.Cursor = Cursors.Default
         Call EnableCtrls(True)
     End Sub
@@ -445,81 +450,91 @@ Partial Public Class MainForm
     ''' Extract VPK threaded version
     ''' </summary>
     Public Sub ExtractVPKThread(outdir As String)
-        ' Files go into a subfolder named m_rootname inside the chosen folder.
-        outdir = outdir & IO.Path.DirectorySeparatorChar & m_rootname
-        LogsBuilder.AppendLine("Extracting VPK Contents...")
-        LogsBuilder.AppendLine(outdir)
-        Dim _bufferSize As Integer
-        Dim totalRead As Long = 0
-        Dim Interval As Integer = 0
-        _bufferSize = 1024 * 1024 * 4
-        If Not Directory.Exists(outdir) Then Directory.CreateDirectory(outdir)
-        ' The trailing separator is normalised to exactly one, so the StartsWith check below
-        ' rejects sibling folders: with outdir "C:\out\Game", a target of "C:\out\GameX\a.bin"
-        ' does not match "C:\out\Game\".
-        Dim outdirFull As String = IO.Path.GetFullPath(outdir).TrimEnd(IO.Path.DirectorySeparatorChar, IO.Path.AltDirectorySeparatorChar) & IO.Path.DirectorySeparatorChar
-        Using _stream As New FileStream(VPKFile, FileMode.Open, FileAccess.Read, FileShare.Read)
-            ' False means the zip stream does not leave _stream open; disposing it also closes the
-            ' file.
-            Using zis As New ZipInputStream(_stream, False)
-                Dim ze As ZipEntry = zis.GetNextEntry()
-                Do Until IsNothing(ze)
-                    If IS_ABORTED Then
-                        Throw New Exception("Operation aborted.")
-                    End If
-                    If ze.IsDirectory Then
-                        ze = zis.GetNextEntry
-                        Continue Do
-                    End If
-                    Dim entryname As String = ze.FileName
-                    ' rootdir is removed from the entry name so files land directly under outdir.
-                    If rootdir <> "" Then entryname = ze.FileName.Replace(rootdir, "")
-                    Dim targetpath As String = IO.Path.GetFullPath(outdir & IO.Path.DirectorySeparatorChar & entryname)
-                    ' Entries whose resolved path leaves outdir (for example names containing
-                    ' "..\") are logged and skipped. Nothing is written for them.
-                    If Not targetpath.StartsWith(outdirFull, StringComparison.OrdinalIgnoreCase) Then
-                        LogsBuilder.AppendLine("Skipped entry outside the output folder: " & ze.FileName)
-                        ze = zis.GetNextEntry
-                        Continue Do
-                    End If
-                    Dim targetdir As String = IO.Path.GetDirectoryName(targetpath)
-                    If Not Directory.Exists(targetdir) Then Directory.CreateDirectory(targetdir)
-                    ' FileMode.Create overwrites any existing file at the target path.
-                    Using _streamWriter As New FileStream(targetpath, FileMode.Create, FileAccess.ReadWrite, FileShare.Read)
-                        Dim _buffer As Byte() = New Byte(_bufferSize - 1) {}
-                        Dim _bytesRead As Integer = zis.Read(_buffer, 0, _buffer.Length)
-                        Dim percent As Long = _bytesRead
-                        totalRead += _bytesRead
-                        Do While _bytesRead > 0
-                            If IS_ABORTED Then
-                                Throw New Exception("Operation aborted.")
-                            End If
-                            _streamWriter.Write(_buffer, 0, _bytesRead)
-                            ' Interval counts 0, 1, 2, 3, so the status text is refreshed on every
-                            ' fourth chunk written (about 16 MiB with full buffers). The counter
-                            ' is not reset between entries.
-                            If Interval > 2 Then
-                                ' The percentage is totalRead divided by decompsize, counted
-                                ' across all entries, not per file.
-                                StatusStripTextUpdate(StatusStripDetails, ToolStripStatusLabelStatus, "Extracting: " & entryname & " - " & Format(totalRead / decompsize, "#0%"))
-                                Application.DoEvents()
-                                Interval = 0
-                            Else
-                                Interval += 1
-                            End If
-                            _bytesRead = zis.Read(_buffer, 0, _buffer.Length)
+        Try
+            ' Files go into a subfolder named m_rootname inside the chosen folder.
+            outdir = outdir & IO.Path.DirectorySeparatorChar & m_rootname
+            LogsBuilder.AppendLine("Extracting VPK Contents...")
+            LogsBuilder.AppendLine(outdir)
+            Dim _bufferSize As Integer
+            Dim totalRead As Long = 0
+            Dim Interval As Integer = 0
+            _bufferSize = 1024 * 1024 * 4
+            If Not Directory.Exists(outdir) Then Directory.CreateDirectory(outdir)
+            ' The trailing separator is normalised to exactly one, so the StartsWith check below
+            ' rejects sibling folders: with outdir "C:\out\Game", a target of "C:\out\GameX\a.bin"
+            ' does not match "C:\out\Game\".
+            Dim outdirFull As String = IO.Path.GetFullPath(outdir).TrimEnd(IO.Path.DirectorySeparatorChar, IO.Path.AltDirectorySeparatorChar) & IO.Path.DirectorySeparatorChar
+            Using _stream As New FileStream(VPKFile, FileMode.Open, FileAccess.Read, FileShare.Read)
+                ' False means the zip stream does not leave _stream open; disposing it also closes the
+                ' file.
+                Using zis As New ZipInputStream(_stream, False)
+                    Dim ze As ZipEntry = zis.GetNextEntry()
+                    Do Until IsNothing(ze)
+                        If IS_ABORTED Then
+                            Throw New Exception("Operation aborted.")
+                        End If
+                        If ze.IsDirectory Then
+                            ze = zis.GetNextEntry
+                            Continue Do
+                        End If
+                        Dim entryname As String = ze.FileName
+                        ' rootdir is removed from the entry name so files land directly under outdir.
+                        If rootdir <> "" Then entryname = ze.FileName.Replace(rootdir, "")
+                        Dim targetpath As String = IO.Path.GetFullPath(outdir & IO.Path.DirectorySeparatorChar & entryname)
+                        ' Entries whose resolved path leaves outdir (for example names containing
+                        ' "..\") are logged and skipped. Nothing is written for them.
+                        If Not targetpath.StartsWith(outdirFull, StringComparison.OrdinalIgnoreCase) Then
+                            LogsBuilder.AppendLine("Skipped entry outside the output folder: " & ze.FileName)
+                            ze = zis.GetNextEntry
+                            Continue Do
+                        End If
+                        Dim targetdir As String = IO.Path.GetDirectoryName(targetpath)
+                        If Not Directory.Exists(targetdir) Then Directory.CreateDirectory(targetdir)
+                        ' FileMode.Create overwrites any existing file at the target path.
+                        Using _streamWriter As New FileStream(targetpath, FileMode.Create, FileAccess.ReadWrite, FileShare.Read)
+                            Dim _buffer As Byte() = New Byte(_bufferSize - 1) {}
+                            Dim _bytesRead As Integer = zis.Read(_buffer, 0, _buffer.Length)
+                            Dim percent As Long = _bytesRead
                             totalRead += _bytesRead
-                            percent += _bytesRead
-                        Loop
-                    End Using
-                    ze = zis.GetNextEntry
-                Loop
-                StatusStripTextUpdate(StatusStripDetails, ToolStripStatusLabelStatus, "Extracting complete.")
-                Application.DoEvents()
-                LogsBuilder.AppendLine("Extracting complete.")
-                LogsBuilder.AppendLine()
+                            Do While _bytesRead > 0
+                                If IS_ABORTED Then
+                                    Throw New Exception("Operation aborted.")
+                                End If
+                                _streamWriter.Write(_buffer, 0, _bytesRead)
+                                ' Interval counts 0, 1, 2, 3, so the status text is refreshed on every
+                                ' fourth chunk written (about 16 MiB with full buffers). The counter
+                                ' is not reset between entries.
+                                If Interval > 2 Then
+                                    ' The percentage is totalRead divided by decompsize, counted
+                                    ' across all entries, not per file.
+                                    StatusStripTextUpdate(StatusStripDetails, ToolStripStatusLabelStatus, "Extracting: " & entryname & " - " & Format(totalRead / decompsize, "#0%"))
+                                    Application.DoEvents()
+                                    Interval = 0
+                                Else
+                                    Interval += 1
+                                End If
+                                _bytesRead = zis.Read(_buffer, 0, _buffer.Length)
+                                totalRead += _bytesRead
+                                percent += _bytesRead
+                            Loop
+                        End Using
+                        ze = zis.GetNextEntry
+                    Loop
+                    StatusStripTextUpdate(StatusStripDetails, ToolStripStatusLabelStatus, "Extracting complete.")
+                    Application.DoEvents()
+                    LogsBuilder.AppendLine("Extracting complete.")
+                    LogsBuilder.AppendLine()
+                End Using
             End Using
-        End Using
+        Catch ex As Exception
+            ' An abort or a failed read or write is reported, as the other workers report theirs,
+            ' instead of ending the program.
+            If Me.IsHandleCreated Then
+                LogsBuilder.AppendLine(ex.Message).AppendLine()
+                StatusStripTextUpdate(StatusStripDetails, ToolStripStatusLabelStatus, ex.Message)
+                Application.DoEvents()
+            End If
+        End Try
     End Sub
 
     Private Sub FlatViewFilesFoldersToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles FlatViewFilesFoldersToolStripMenuItem.Click

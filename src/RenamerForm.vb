@@ -397,9 +397,9 @@ Public Class RenamerForm
                     My.Computer.FileSystem.RenameFile(VPKFile, TextBoxNewName.Text)
                     ' GetDirectoryName of a file in a root folder already ends with a separator.
                     ' "C:\" plus "\" plus the name gives "C:\\name", which the next line
-                    ' collapses.
+                    ' collapses; the first character is kept, so a network path keeps its "\\".
                     VPKFile = IO.Path.GetDirectoryName(VPKFile) & IO.Path.DirectorySeparatorChar & TextBoxNewName.Text
-                    VPKFile = VPKFile.Replace("\\", "\")
+                    VPKFile = VPKFile.Substring(0, 1) & VPKFile.Substring(1).Replace("\\", "\")
                     LogsBuilder.AppendLine("Renamed To:")
                     LogsBuilder.AppendLine(VPKFile).AppendLine()
                 Else
@@ -408,7 +408,7 @@ Public Class RenamerForm
                     Dim frontslss As String = VPKFolder
                     My.Computer.FileSystem.RenameDirectory(VPKFolder, TextBoxNewName.Text)
                     VPKFolder = IO.Path.GetDirectoryName(VPKFolder) & IO.Path.DirectorySeparatorChar & TextBoxNewName.Text
-                    VPKFolder = VPKFolder.Replace("\\", "\")
+                    VPKFolder = VPKFolder.Substring(0, 1) & VPKFolder.Substring(1).Replace("\\", "\")
 
                     Dim dicts As New Dictionary(Of String, Long)
                     ' A new dictionary is built because keys cannot be changed in place or while
@@ -445,7 +445,7 @@ Public Class RenamerForm
     ''' </summary>
     Private Sub ButtonRemove_Click(sender As System.Object, e As System.EventArgs) Handles ButtonRemove.Click
         If ComboBoxFormatProfile.Text <> "" AndAlso ComboBoxFormatProfile.Items.Contains(ComboBoxFormatProfile.Text) Then
-            ComboBoxFormatProfile.Items.Remove(ComboBoxFormatProfile.SelectedItem)
+            ComboBoxFormatProfile.Items.Remove(ComboBoxFormatProfile.Text)
         End If
     End Sub
 
