@@ -42,6 +42,43 @@ Public Class FtpTests
     End Sub
 
     <Fact>
+    Public Sub ClosingTheWindowBeforeTheFirstFileEndsTheUpload()
+        Directory.CreateDirectory(Path.Combine(console, "ux0:", "data"))
+        Dim files = Sample.Content()
+        For folder As Integer = 1 To 300
+            files("data/f" & folder & "/x.dat") = {1}
+        Next
+        Dim written As String = Sample.Write(files, dir)
+        Using server As New LocalServer("-m pyftpdlib -i 127.0.0.1 -p PORT -u vita -P vita -w -d " & console)
+            Open(NewForm(), Path.Combine(written, "game.vpk"))
+            m_hostip = "127.0.0.1" : m_hostport = server.Port
+            Dim failure As Exception = Nothing
+            Dim report As Threading.ThreadExceptionEventHandler = Sub(sender, e) failure = e.Exception
+            AddHandler Application.ThreadException, report
+            ' Shown modally, as the program shows it; the window is closed while the folders are made.
+            Using ftp As New FTPForm, start As New Timer With {.Interval = 100}, closer As New Timer With {.Interval = 50}
+                AddHandler closer.Tick, Sub()
+                                            closer.Stop()
+                                            ftp.Close()
+                                        End Sub
+                AddHandler start.Tick, Sub()
+                                           start.Stop()
+                                           ftp.ButtonConnect.PerformClick()
+                                           ftp.ComboBoxUploadToPath.Text = "data/"
+                                           closer.Start()
+                                           ftp.ButtonUpload.PerformClick()
+                                       End Sub
+                start.Start()
+                ftp.ShowDialog()
+            End Using
+            RemoveHandler Application.ThreadException, report
+            Assert.Null(failure)
+            Assert.Contains("Connection was aborted.", LogsBuilder.ToString)
+            Assert.False(File.Exists(Path.Combine(console, "ux0:", "data", "PCSE00123", "eboot.bin")))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub AWrongPortShowsTheConnectionError()
         Open(NewForm(), Path.Combine(dir, "game.vpk"))
         m_hostip = "127.0.0.1" : m_hostport = "1"

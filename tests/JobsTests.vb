@@ -44,6 +44,12 @@ Public Class JobsTests
         Next
         Assert.False(IO.File.Exists(Path.Combine(dir, "evil.txt")))
         Assert.Contains("Skipped entry outside the output folder", LogsBuilder.ToString)
+        ' A file where the package's folder would go: the error is reported, the program goes on.
+        Dim blocked As String = Path.Combine(dir, "blocked")
+        Directory.CreateDirectory(blocked)
+        File.WriteAllText(Path.Combine(blocked, "PCSE00123"), "")
+        form.ExtractVPKThread(blocked)
+        Assert.NotEqual("Extracting complete.", form.ToolStripStatusLabelStatus.Text)
     End Sub
 
     <Fact>
@@ -56,6 +62,19 @@ Public Class JobsTests
         form.ExtractSelectedVPKThread(output, selected)
         Assert.Equal(Sample.Content()("data/sub/level2.dat"), File.ReadAllBytes(Path.Combine(output, "PCSE00123", "data", "sub", "level2.dat")))
         Assert.False(File.Exists(Path.Combine(output, "PCSE00123", "eboot.bin")))
+        ' Among all that Find "*" lists, a folder and a file inside it are taken once.
+        CloseWhenShown(Of FindForm)(Sub(f)
+                                        f.TextBoxFind.Text = "*"
+                                        f.ButtonFind.PerformClick()
+                                    End Sub)
+        form.FindFilesFoldersToolStripMenuItem.PerformClick()
+        findFRM.FindString = ""
+        For Each item As ListViewItem In form.ListViewFiles.Items
+            item.Selected = item.Text = "sub" OrElse item.Text = "level2.dat"
+        Next
+        selected.Clear()
+        Assert.True(form.GetSelectedItems(selected))
+        Assert.Equal({"data/sub/level2.dat"}, selected.Keys)
     End Sub
 
     <Fact>
@@ -68,6 +87,19 @@ Public Class JobsTests
         form = Open(NewForm(), Package())
         form.DataScan()
         Assert.StartsWith("Scan complete, no suspicion data were found", form.ToolStripStatusLabelStatus.Text)
+        ' A code whose start repeats is found right after a part of it.
+        Dim codes = form.GetType().GetField("criticalcodes", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic)
+        Dim builtin As Object = codes.GetValue(Nothing)
+        codes.SetValue(Nothing, {"osos0:"})
+        Open(form, Path.Combine(Sample.Write(Sample.Content(extra:="ososos0:"), dir), "game.vpk")).DataScan()
+        codes.SetValue(Nothing, builtin)
+        Assert.True(IS_SUSP)
+        ' An abort while the window waits for the scan ends the scan and gives the controls back.
+        IS_ABORTED = True
+        form.CompleteFilesScanToolStripMenuItem.PerformClick()
+        PumpUntil(Function() Not _thread.IsAlive)
+        IS_ABORTED = False
+        Assert.True(form.CompleteFilesScanToolStripMenuItem.Enabled)
     End Sub
 
     <Fact>

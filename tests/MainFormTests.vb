@@ -56,6 +56,16 @@ Public Class MainFormTests
     End Sub
 
     <Fact>
+    Public Sub AFolderSizeCountsOnlyTheFilesInsideIt()
+        Dim files = Sample.Content()
+        files("savedata.bin") = New Byte(99) {}
+        Dim written As String = Sample.Write(files, dir)
+        For Each source In {Path.Combine(written, "game.vpk"), Path.Combine(written, "PCSE00123")}
+            Assert.Contains("data|" & RoundBytes(1200), Items(Open(NewForm(), source)))
+        Next
+    End Sub
+
+    <Fact>
     Public Sub ReloadLoadsThePackageAgainEachTime()
         Dim form = Open(ShownForm(), Path.Combine(dir, "game.vpk"))
         For reload As Integer = 1 To 6
