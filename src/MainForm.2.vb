@@ -91,8 +91,7 @@ Partial Public Class MainForm
 
                 End Using
 
-                ' The root is listed even when every file sits at the top of the archive.
-                Dim BigListOfVpkPaths As New ArrayList From {rootname}
+                Dim BigListOfVpkPaths As New ArrayList
                 For Each diry In BigListOfFilesDirectories
                     Dim _FullPath As String = diry.Replace(Path.DirectorySeparatorChar, "/")
                     If _FullPath <> "" Then
