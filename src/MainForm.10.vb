@@ -130,6 +130,18 @@ Partial Public Class MainForm
         MessageBox.Show(ex.Message, "Confirmation", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
     End Sub
 
+    ''' <summary>
+    ''' Runs a tool that waits for its worker. An abort raised while it waits ends here and goes to
+    ''' the status bar, so the caller enables the controls again.
+    ''' </summary>
+    Private Sub RunTool(tool As Action)
+        Try
+            tool()
+        Catch ex As Exception
+            StatusStripTextUpdate(StatusStripDetails, ToolStripStatusLabelStatus, ex.Message)
+        End Try
+    End Sub
+
     Private Sub DisableSAFEToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles DisableSAFEToolStripMenuItem.Click, ButtonDisablePre.Click
         ChangePremissions(False)
     End Sub

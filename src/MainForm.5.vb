@@ -333,16 +333,13 @@ Partial Public Class MainForm
         EnableCtrls(False)
         Me.Cursor = Cursors.AppStarting
         Application.DoEvents()
-        Try
-            If Publicers.CreateVpkMode = Publicers.CREATEMODE.Full Then
-                CreateVPKFull()
-            Else
-                CreateVPKInstaller()
-            End If
-        Catch ex As Exception
-            ' An abort raised while waiting for the worker ends here, so the controls are enabled again.
-            StatusStripTextUpdate(StatusStripDetails, ToolStripStatusLabelStatus, ex.Message)
-        End Try
+        RunTool(Sub()
+                    If Publicers.CreateVpkMode = Publicers.CREATEMODE.Full Then
+                        CreateVPKFull()
+                    Else
+                        CreateVPKInstaller()
+                    End If
+                End Sub)
         EnableCtrls(True)
         Me.Cursor = Cursors.Default
         Application.DoEvents()

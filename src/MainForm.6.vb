@@ -184,12 +184,7 @@ Partial Public Class MainForm
         Me.VPKsCompressionToolStripMenuItem.Enabled = False
         Application.DoEvents()
 
-        Try
-            Me.DataScan()
-        Catch ex As Exception
-            ' An abort raised while waiting for the worker ends here, so the controls are enabled again.
-            StatusStripTextUpdate(Me.StatusStripDetails, Me.ToolStripStatusLabelStatus, ex.Message)
-        End Try
+        RunTool(AddressOf Me.DataScan)
 
         Me.EnableCtrls(True)
 
@@ -226,12 +221,7 @@ Partial Public Class MainForm
 
         Me.EnableCtrls(False)
 
-        Try
-            Me.CRC32Hasher()
-        Catch ex As Exception
-            ' An abort raised while waiting for the worker ends here, so the controls are enabled again.
-            StatusStripTextUpdate(Me.StatusStripDetails, Me.ToolStripStatusLabelStatus, ex.Message)
-        End Try
+        RunTool(AddressOf Me.CRC32Hasher)
 
         Me.EnableCtrls(True)
 

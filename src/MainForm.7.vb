@@ -280,12 +280,7 @@ SkipToNextFileEntry:
         Dim abool As Boolean = GetSelectedItems(alist)
 
         If abool Then
-            Try
-                ExtractSelectedVPK(alist)
-            Catch ex As Exception
-                ' An abort raised while waiting for the worker ends here, so the controls are enabled again.
-                StatusStripTextUpdate(StatusStripDetails, ToolStripStatusLabelStatus, ex.Message)
-            End Try
+            RunTool(Sub() ExtractSelectedVPK(alist))
         Else
             MessageBox.Show("No files were found in the selected folder!", "Confirmation", MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End If

@@ -413,12 +413,7 @@ Partial Public Class MainForm
         ' thread to end.
         Call EnableCtrls(False)
         Me.Cursor = Cursors.AppStarting
-        Try
-            Call Me.ExtractVPK()
-        Catch ex As Exception
-            ' An abort raised while waiting for the worker ends here, so the controls are enabled again.
-            StatusStripTextUpdate(StatusStripDetails, ToolStripStatusLabelStatus, ex.Message)
-        End Try
+        RunTool(AddressOf Me.ExtractVPK)
         Me.Cursor = Cursors.Default
         Call EnableCtrls(True)
     End Sub
