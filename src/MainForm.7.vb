@@ -301,8 +301,9 @@ SkipToNextFileEntry:
                 valid = True
                 ' Keys drop everything up to the first "/". A file selected both on its own and
                 ' through its folder is taken, and counted, once.
-                If Not alist.ContainsKey(selfile.Tag.ToString.Substring(selfile.Tag.ToString.IndexOf("/") + 1)) Then
-                    alist.Add(selfile.Tag.ToString.Substring(selfile.Tag.ToString.IndexOf("/") + 1), DataType.File)
+                Dim key As String = selfile.Tag.ToString.Substring(selfile.Tag.ToString.IndexOf("/") + 1)
+                If Not alist.ContainsKey(key) Then
+                    alist.Add(key, DataType.File)
                     overall_sel_size += selfile.SubItems(1).Tag
                 End If
             Else
