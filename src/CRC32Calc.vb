@@ -155,7 +155,7 @@ Friend Class CRC32Calc
     ''' It does not reset CRC32Result, which is what Clean is for. FileSize is only stored.
     ''' </summary>
     Sub HashFromBytes(ByVal Bytes As Byte(), ByVal BytesRead As Int32, ByVal FileSize As Long, ByVal FirstRound As Boolean)
-        Dim byTabelIndex As Integer
+        Dim byTableIndex As Integer
 
         Try
             m_isbusy = True
@@ -181,9 +181,9 @@ Friend Class CRC32Calc
             ' Add bytes as crc32 bit code
             For i As Integer = 0 To BytesRead - 1
                 ' And binds tighter than Xor, so this is (CRC32Result And &HFF) Xor Bytes(i).
-                byTabelIndex = CRC32Result And &HFF Xor Bytes(i)
+                byTableIndex = CRC32Result And &HFF Xor Bytes(i)
                 CRC32Result = (CRC32Result And &HFFFFFF00) \ 256 And &HFFFFFF
-                CRC32Result = CRC32Result Xor CRC32Table(byTabelIndex)
+                CRC32Result = CRC32Result Xor CRC32Table(byTableIndex)
             Next i
 
         Catch ex As Exception

@@ -594,7 +594,7 @@ Module Functions
             ' The flag is reset first because FindByte sets it on a match. A flag left from an
             ' earlier search would end this scan after its first chunk.
             exitwhile = False
-            Dim rezult As Long = 0
+            Dim result As Long = 0
             ' One buffer of buffersize bytes is reused for every read.
             Dim chunk As Byte() = New Byte(buffersize - 1) {}
             fs.Seek(Position, SeekOrigin.Begin)
@@ -602,14 +602,14 @@ Module Functions
             Dim starts As Long = 0
             While bytesRead > 0 ' Loop through the file until the end
                 ' Only the bytes of this read are searched; a hit is turned into its offset in the file.
-                rezult = ProcessChunk(chunk, bytesRead, findbytes)
-                If rezult <> -1 Then rezult += Position + starts
+                result = ProcessChunk(chunk, bytesRead, findbytes)
+                If result <> -1 Then result += Position + starts
                 bytesRead = fs.Read(chunk, 0, buffersize)
                 starts += buffersize
                 ' The flag is checked only after the next read, so a match still costs one more
-                ' read. rezult keeps the value from the matching chunk.
+                ' read. result keeps the value from the matching chunk.
                 If exitwhile Then
-                    Return rezult
+                    Return result
                 End If
             End While
         End Using
@@ -780,7 +780,7 @@ Module Functions
         Application.DoEvents()
     End Sub
 
-    Public Function RgbStrToRbgColor(Rgb As String) As Color
+    Public Function RgbStrToRgbColor(Rgb As String) As Color
         Dim Red As String, Green As String, Blue As String, Alpha As String
 
         ' Val returns a Double, held here as a String and converted back by CInt. Values outside 0

@@ -149,15 +149,15 @@ Partial Public Class MainForm
         SplitContainer1.AllowDrop = False
         Publicers.LogsBuilder.Clear()
         Publicers.LogsBuilder.AppendLine("VPKViewer v0.5b Copyright (c) QUABETOR 2016").AppendLine()
-        If File.Exists(Publicers.customefont) Then
+        If File.Exists(Publicers.customfont) Then
             Publicers.pfc = New Drawing.Text.PrivateFontCollection
-            Publicers.pfc.AddFontFile(Publicers.customefont)
+            Publicers.pfc.AddFontFile(Publicers.customfont)
             If Configs.m_customfontsize <> 11 AndAlso Configs.m_customfontsize >= 6 Then
                 Publicers.LogsBuilder.AppendLine("Custom font has been found and loaded with this size ( " & Configs.m_customfontsize & " ) :")
             Else
                 Publicers.LogsBuilder.AppendLine("Custom font has been found and loaded:")
             End If
-            Publicers.LogsBuilder.AppendLine(Publicers.customefont).AppendLine()
+            Publicers.LogsBuilder.AppendLine(Publicers.customfont).AppendLine()
             Me.FrameBoxImage.Font = New Drawing.Font(Publicers.pfc.Families(0), Configs.m_customfontsize, FontStyle.Bold)
         End If
         Publicers.IS_SUSP = False

@@ -157,7 +157,7 @@ Partial Public Class MainForm
                         Dim count = 0
                         LogsBuilder.AppendLine("Creating Small VPK Installer...")
                         ' A folder listing with one file or fewer counts as empty.
-                        If seacrhfolders.Files.Count <= 1 Then Throw New Exception("No data were found in the selected folder.")
+                        If searchfolders.Files.Count <= 1 Then Throw New Exception("No data were found in the selected folder.")
                         DeleteFiles({.FileName})
                         Using zipOutputFile As ZipFile = New ZipFile(.FileName)
                             With zipOutputFile
@@ -180,7 +180,7 @@ Partial Public Class MainForm
                                 End If
                                 Dim GetEntryName As String = ""
 
-                                For Each entry As KeyValuePair(Of String, Long) In seacrhfolders.Files
+                                For Each entry As KeyValuePair(Of String, Long) In searchfolders.Files
                                     ' The entry name is the path relative to VPKFolder, with the
                                     ' leading separator dropped. For example,
                                     ' "C:\games\ABC\sce_sys\icon0.png" with VPKFolder
@@ -278,7 +278,7 @@ Partial Public Class MainForm
             Dim _totalRead As Long = 0
             Dim _totalsize As Long = 0
             ' The sum of all file sizes is the denominator for the progress percentage.
-            For Each entry As KeyValuePair(Of String, Long) In seacrhfolders.Files
+            For Each entry As KeyValuePair(Of String, Long) In searchfolders.Files
                 _totalsize += entry.Value
             Next
             ' 1024 * 1024 * 4 = 4,194,304 bytes per read.
@@ -311,7 +311,7 @@ Partial Public Class MainForm
                 takeOutput.Comment = "CREATED BY VPKVIEWER (C) QUABETOR 2016"
 
                 Dim GetEntryName As String
-                For Each entry As KeyValuePair(Of String, Long) In seacrhfolders.Files
+                For Each entry As KeyValuePair(Of String, Long) In searchfolders.Files
                     GetEntryName = entry.Key.Replace(VPKFolder, "").Substring(1)
                     ' Everything written until the next PutNextEntry belongs to this entry.
                     takeOutput.PutNextEntry(GetEntryName)
@@ -343,7 +343,7 @@ Partial Public Class MainForm
             StatusStripTextUpdate(StatusStripDetails, ToolStripStatusLabelStatus, "Creating Complete.")
             LogsBuilder.Append("FileName: ").Append(outfile).AppendLine()
             LogsBuilder.Append("FileSize: ").Append(RoundBytes(New IO.FileInfo(outfile).Length)).AppendLine()
-            LogsBuilder.Append("TotalFiles: ").Append(seacrhfolders.Files.Count).AppendLine()
+            LogsBuilder.Append("TotalFiles: ").Append(searchfolders.Files.Count).AppendLine()
             LogsBuilder.Append("CompressionLevel: ").Append(m_vpkcompression.ToString).AppendLine()
             LogsBuilder.AppendLine("Creating Complete.").AppendLine()
             Application.DoEvents()

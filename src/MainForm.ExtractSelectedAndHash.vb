@@ -427,22 +427,22 @@ SkipToNextFileEntry:
                 End Using
 
             Else
-                seacrhfolders = New SearchInsideFolders(VPKFolder, True)
-                seacrhfolders.Search()
+                searchfolders = New SearchInsideFolders(VPKFolder, True)
+                searchfolders.Search()
 
                 ' A folder with at most one file counts as having no data.
-                If seacrhfolders.Files.Count <= 1 Then
+                If searchfolders.Files.Count <= 1 Then
                     Throw New Exception("No data were found in the selected folder.")
                 End If
 
-                Dim msize As Long = seacrhfolders.Size
+                Dim msize As Long = searchfolders.Size
                 Dim lolololol As Integer = 0
 
                 LogsBuilder.AppendLine("Hashing Files:").AppendLine()
 
                 Dim chunksize As Integer = 4194304
 
-                For Each it In seacrhfolders.Files
+                For Each it In searchfolders.Files
                     ' Strips the folder prefix and its separator: "C:\pak\maps\a.bsp" under
                     ' "C:\pak" becomes "maps\a.bsp".
                     Dim m_rfile As String = it.Key.Replace(VPKFolder, "").Substring(1)

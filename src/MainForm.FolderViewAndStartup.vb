@@ -374,9 +374,9 @@ Partial Public Class MainForm
         LoadParamsBase()
         LoadSettings()
 
-        FrameBoxImage.ForeColor = RgbStrToRbgColor(m_customfontcolor)
-        FrameBoxImage.FontColor = RgbStrToRbgColor(m_customfontcolor)
-        FrameBoxImage.FontColorOutline = RgbStrToRbgColor(m_customfontoutlinecolor)
+        FrameBoxImage.ForeColor = RgbStrToRgbColor(m_customfontcolor)
+        FrameBoxImage.FontColor = RgbStrToRgbColor(m_customfontcolor)
+        FrameBoxImage.FontColorOutline = RgbStrToRgbColor(m_customfontoutlinecolor)
 
         'set menu settings
         StandardButtonsToolStripMenuItem.Checked = m_standardbtn
@@ -415,19 +415,19 @@ Partial Public Class MainForm
         ButtonHashFiles.Visible = If(m_standardbtn = False, False, True)
         ButtonInfos.Visible = If(m_standardbtn = False, False, True)
         '--
-        customefont = m_customfontfile.ToLower.Replace("%cd%", Path.GetDirectoryName(Application.ExecutablePath))
-        customefont = customefont.Replace(".vshost", "")
+        customfont = m_customfontfile.ToLower.Replace("%cd%", Path.GetDirectoryName(Application.ExecutablePath))
+        customfont = customfont.Replace(".vshost", "")
 
         ' The default name resolves to the executable path with .exe turned into .fnt, e.g.
         ' "c:\tools\vpk viewer.exe" becomes "c:\tools\vpk viewer.fnt"; the path is already
         ' lowercase here.
-        If customefont.ToLower = "vpkviewer.fnt" Then
-            customefont = Application.ExecutablePath.ToLower.Replace(".exe", ".fnt")
-            m_customfontfile = customefont
+        If customfont.ToLower = "vpkviewer.fnt" Then
+            customfont = Application.ExecutablePath.ToLower.Replace(".exe", ".fnt")
+            m_customfontfile = customfont
         End If
 
-        If IO.File.Exists(customefont) Then
-            pfc.AddFontFile(customefont)
+        If IO.File.Exists(customfont) Then
+            pfc.AddFontFile(customfont)
             ' The size is mentioned in the log only when it differs from 11 and is at least 6; the
             ' font is created with the stored size either way.
             If m_customfontsize <> 11 AndAlso m_customfontsize >= 6 Then
@@ -435,7 +435,7 @@ Partial Public Class MainForm
             Else
                 LogsBuilder.AppendLine("Custom font has been found and loaded:")
             End If
-            LogsBuilder.AppendLine(customefont).AppendLine()
+            LogsBuilder.AppendLine(customfont).AppendLine()
             FrameBoxImage.Font = New Font(pfc.Families(0), m_customfontsize, FontStyle.Bold)
         End If
 

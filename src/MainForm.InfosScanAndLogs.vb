@@ -446,7 +446,7 @@ Partial Public Class MainForm
                 End Using
 
             Else
-                For Each file In seacrhfolders.Files
+                For Each file In searchfolders.Files
 
                     If Not m_fullvpkscan Then
 

@@ -219,15 +219,15 @@ Partial Public Class MainForm
                 Dim BigListOfFilesDirectories As New ArrayList, BigListOfFilesPaths As New ArrayList, TmpVpkCabinet As New List(Of VPKArchive)
 
                 ListBuilder = New Text.StringBuilder
-                seacrhfolders = New SearchInsideFolders(infile, True)
-                seacrhfolders.Search()
+                searchfolders = New SearchInsideFolders(infile, True)
+                searchfolders.Search()
                 ' A result with fewer than two entries is treated as an empty folder and reported
                 ' through the Catch block.
-                If seacrhfolders.Files.Count <= 1 Then Throw New Exception("No data were found in the selected folder.")
-                Dim totalsize As Long = seacrhfolders.Size
+                If searchfolders.Files.Count <= 1 Then Throw New Exception("No data were found in the selected folder.")
+                Dim totalsize As Long = searchfolders.Size
 
                 Dim RootDir As String = Nothing
-                For Each ADiry As KeyValuePair(Of String, Long) In seacrhfolders.Files
+                For Each ADiry As KeyValuePair(Of String, Long) In searchfolders.Files
                     ' Removing the selected folder's path leaves a relative name. An entry equal
                     ' to the folder itself becomes empty and is skipped.
                     Dim filename As String = ADiry.Key.Replace(infile, "")

@@ -208,7 +208,7 @@ Partial Public Class MainForm
             Using output As New ZipFile(outfile)
                 If LoadVPKMode = LOADMODE.Folder Then
                     ' The folder's files as loaded, named from the folder as the create tools name them.
-                    For Each name As String In seacrhfolders.Files.Keys
+                    For Each name As String In searchfolders.Files.Keys
                         Dim relative As String = name.Replace(VPKFolder, "").Substring(1).Replace(Path.DirectorySeparatorChar, "/")
                         If IsLoaderModule(relative) Then output.AddEntry(relative, File.ReadAllBytes(name))
                     Next

@@ -75,10 +75,10 @@ Module Publicers
     Public IS_SUSP As Boolean = False
     Public IS_SUSP_FILE As String = Nothing
     Public IS_SUSP_FILE_COUNT As Integer = 0
-    Public seacrhfolders As New SearchInsideFolders
+    Public searchfolders As New SearchInsideFolders
     Public rootdir As String = Nothing
     Public pfc As New Text.PrivateFontCollection
-    Public customefont As String
+    Public customfont As String
     Public ftpFluent As New FluentFTP.FtpClient
     Public sw As Stopwatch
 

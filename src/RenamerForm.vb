@@ -413,10 +413,10 @@ Public Class RenamerForm
                     Dim dicts As New Dictionary(Of String, Long)
                     ' A new dictionary is built because keys cannot be changed in place or while
                     ' enumerating. A key that repeats after rewriting makes Add throw.
-                    For Each f As KeyValuePair(Of String, Long) In seacrhfolders.Files
+                    For Each f As KeyValuePair(Of String, Long) In searchfolders.Files
                         dicts.Add(f.Key.Replace(frontslss, VPKFolder), f.Value)
                     Next
-                    seacrhfolders.Files = dicts
+                    searchfolders.Files = dicts
 
                     LogsBuilder.AppendLine("Renamed To:")
                     LogsBuilder.AppendLine(VPKFolder).AppendLine()
