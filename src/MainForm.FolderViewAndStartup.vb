@@ -297,15 +297,14 @@ Partial Public Class MainForm
                 For Each Item As Xml.XmlNode In nodes
                     ' A dumper element missing any of these attributes throws, and the Catch below
                     ' replaces the whole list with an empty one, dropping entries already added.
-                    Dim mcrsh As String = Item.Attributes("key").InnerText.ToUpper
-                    Dim mcrname As String = Item.Attributes("name").InnerText.ToUpper
-                    Dim mcrsize As String = Item.Attributes("size").InnerText.ToUpper
-                    Dim mcmhash As String = Item.Attributes("crc32").InnerText.ToUpper
-                    Dim mcrsupx As String = Item.Attributes("path").InnerText.ToUpper
-                    Dim mcrpath As String = Item.InnerText
+                    Dim dumperkey As String = Item.Attributes("key").InnerText.ToUpper
+                    Dim dumpername As String = Item.Attributes("name").InnerText.ToUpper
+                    Dim dumpersize As String = Item.Attributes("size").InnerText.ToUpper
+                    Dim dumpercrc32 As String = Item.Attributes("crc32").InnerText.ToUpper
+                    Dim dumperpath As String = Item.Attributes("path").InnerText.ToUpper
                     ' Val reads leading digits and gives 0 for a non-numeric size, so "12abc"
                     ' stores 12.
-                    NewParamList.Add(New DumperNames.DumperName With {.Short = mcrsh, .Name = mcrname, .Size = Val(mcrsize), .Crc32 = mcmhash, .Suprx = mcrsupx})
+                    NewParamList.Add(New DumperNames.DumperName With {.Short = dumperkey, .Name = dumpername, .Size = Val(dumpersize), .Crc32 = dumpercrc32, .Suprx = dumperpath})
                 Next
 
                 nodes = xmlfile.GetElementsByTagName("code")
