@@ -71,15 +71,15 @@ Partial Public Class MainForm
 
                 Dim m_chunksize As Integer
                 Dim m_decompsize As Long = 0
-                Dim fudge As Integer = 0
+                Dim statuscount As Integer = 0
                 ' 4194304 bytes is 4 MiB, the read buffer size per chunk.
                 m_chunksize = 4194304
 
                 If Not Directory.Exists(outdir) Then Directory.CreateDirectory(outdir)
 
                 Using m_stream As New IO.FileStream(VPKFile, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.Read)
-                    Using zipThing As New ZipInputStream(m_stream, False)
-                        Dim e As ZipEntry = zipThing.GetNextEntry()
+                    Using zipinput As New ZipInputStream(m_stream, False)
+                        Dim e As ZipEntry = zipinput.GetNextEntry()
 
                         ' ZipInputStream is forward-only. Entries come in archive order, and Read
                         ' returns only the current entry's data, so each entry is checked against
@@ -107,7 +107,7 @@ Partial Public Class MainForm
 
                                     If (e.IsDirectory) AndAlso (Not Directory.Exists(outdir + Path.DirectorySeparatorChar + Path.GetDirectoryName(filename))) Then
                                         Directory.CreateDirectory(outdir + Path.DirectorySeparatorChar + Path.GetDirectoryName(filename))
-                                        e = zipThing.GetNextEntry()
+                                        e = zipinput.GetNextEntry()
                                         ' Jumps past the GetNextEntry at the end of the loop body,
                                         ' so a directory entry advances the reader exactly once.
                                         ' Falling through would also skip the entry after it. The
@@ -125,31 +125,31 @@ Partial Public Class MainForm
                                         Dim m_stream_read As Integer
 
                                         Dim j As Long
-                                        Dim bgw_read(m_chunksize - 1) As Byte
-                                        m_stream_read = zipThing.Read(bgw_read, 0, bgw_read.Length)
+                                        Dim chunk(m_chunksize - 1) As Byte
+                                        m_stream_read = zipinput.Read(chunk, 0, chunk.Length)
                                         j = m_stream_read
                                         m_decompsize += m_stream_read
 
                                         While (m_stream_read > 0)
                                             If (IS_ABORTED) Then Throw New Exception("Operation aborted.")
-                                            write_stream.Write(bgw_read, 0, m_stream_read)
+                                            write_stream.Write(chunk, 0, m_stream_read)
 
-                                            ' fudge counts 0 to 3, so the status refreshes on
-                                            ' every fourth 4 MiB chunk, about every 16 MiB. fudge
+                                            ' statuscount counts 0 to 3, so the status refreshes on
+                                            ' every fourth 4 MiB chunk, about every 16 MiB. statuscount
                                             ' is not reset between files.
-                                            If fudge > 2 Then
+                                            If statuscount > 2 Then
                                                 ' overall_sel_size is set by GetSelectedItems. "/"
                                                 ' yields a Double, so a zero total shows Infinity or
                                                 ' NaN text rather than throwing. "#0%" scales by
                                                 ' 100: 8388608 / 33554432 shows "25%".
                                                 StatusStripTextUpdate(StatusStripDetails, ToolStripStatusLabelStatus, "Extracting: " & filename & " - " & Format((m_decompsize / overall_sel_size), "#0%"))
                                                 Application.DoEvents()
-                                                fudge = 0
+                                                statuscount = 0
                                             Else
-                                                fudge += 1
+                                                statuscount += 1
                                             End If
 
-                                            m_stream_read = zipThing.Read(bgw_read, 0, bgw_read.Length)
+                                            m_stream_read = zipinput.Read(chunk, 0, chunk.Length)
                                             m_decompsize += m_stream_read
                                             j += m_stream_read
                                         End While
@@ -160,7 +160,7 @@ Partial Public Class MainForm
 
                             Next
 
-                            e = zipThing.GetNextEntry()
+                            e = zipinput.GetNextEntry()
 
 SkipToNextFileEntry:
                         End While
@@ -179,12 +179,12 @@ SkipToNextFileEntry:
 
                 Dim m_chunksize As Integer
                 Dim m_decompsize As Long = 0
-                Dim fudge As Integer = 0
+                Dim statuscount As Integer = 0
                 m_chunksize = 4194304
 
                 Using m_stream As New IO.FileStream(VPKFile, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.Read)
-                    Using zipThing As New ZipInputStream(m_stream, False)
-                        Dim e As ZipEntry = zipThing.GetNextEntry()
+                    Using zipinput As New ZipInputStream(m_stream, False)
+                        Dim e As ZipEntry = zipinput.GetNextEntry()
 
                         While (Not IsNothing(e))
                             ' singleFile is compared without its first "/" segment, the same way
@@ -192,7 +192,7 @@ SkipToNextFileEntry:
                             If e.FileName = singleFile.Substring(singleFile.IndexOf("/") + 1) Then
                                 If (IS_ABORTED) Then Throw New Exception("Operation aborted.")
                                 If (e.IsDirectory) Then
-                                    e = zipThing.GetNextEntry()
+                                    e = zipinput.GetNextEntry()
                                 Else
                                     Dim filename As String = e.FileName
 
@@ -206,24 +206,24 @@ SkipToNextFileEntry:
                                         Dim m_stream_read As Integer
 
                                         Dim j As Long
-                                        Dim bgw_read(m_chunksize - 1) As Byte
-                                        m_stream_read = zipThing.Read(bgw_read, 0, bgw_read.Length)
+                                        Dim chunk(m_chunksize - 1) As Byte
+                                        m_stream_read = zipinput.Read(chunk, 0, chunk.Length)
                                         j = m_stream_read
                                         m_decompsize += m_stream_read
 
                                         While (m_stream_read > 0)
                                             If (IS_ABORTED) Then Throw New Exception("Operation aborted.")
-                                            write_stream.Write(bgw_read, 0, m_stream_read)
+                                            write_stream.Write(chunk, 0, m_stream_read)
 
-                                            If fudge > 2 Then
+                                            If statuscount > 2 Then
                                                 StatusStripTextUpdate(StatusStripDetails, ToolStripStatusLabelStatus, "Extracting: " & outdir & " - " & Format((m_decompsize / overall_sel_size), "#0%"))
                                                 Application.DoEvents()
-                                                fudge = 0
+                                                statuscount = 0
                                             Else
-                                                fudge += 1
+                                                statuscount += 1
                                             End If
 
-                                            m_stream_read = zipThing.Read(bgw_read, 0, bgw_read.Length)
+                                            m_stream_read = zipinput.Read(chunk, 0, chunk.Length)
                                             m_decompsize += m_stream_read
                                             j += m_stream_read
                                         End While
@@ -234,7 +234,7 @@ SkipToNextFileEntry:
                                     End Using
                                 End If
                             Else
-                                e = zipThing.GetNextEntry()
+                                e = zipinput.GetNextEntry()
                             End If
                         End While
 
@@ -373,44 +373,44 @@ SkipToNextFileEntry:
 
             If (LoadVPKMode = LOADMODE.File) Then
                 Dim m_decompsize As Long = 0
-                Dim fudge As Integer = 0
+                Dim statuscount As Integer = 0
                 Dim m_chunksize As Integer = 4194304
 
                 Using m_stream As New IO.FileStream(VPKFile, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.Read)
-                    Using zipThing As New Ionic.Zip.ZipInputStream(m_stream, False)
+                    Using zipinput As New Ionic.Zip.ZipInputStream(m_stream, False)
 
                         LogsBuilder.AppendLine("Hashing Files:").AppendLine()
                         StatusStripTextUpdate(StatusStripDetails, ToolStripStatusLabelStatus, "Hashing Files...")
-                        Dim e As ZipEntry = zipThing.GetNextEntry()
+                        Dim e As ZipEntry = zipinput.GetNextEntry()
 
                         While Not IsNothing(e)
                             If (IS_ABORTED) Then Throw New Exception("Operation aborted.")
                             ' Entries with no data, such as directories and empty files, get no
                             ' SFV line.
-                            If (e.UncompressedSize <= 0L) Then e = zipThing.GetNextEntry() : Continue While
+                            If (e.UncompressedSize <= 0L) Then e = zipinput.GetNextEntry() : Continue While
 
                             Dim m_stream_read As Integer
-                            Dim bgw_read(m_chunksize - 1) As Byte
-                            m_stream_read = zipThing.Read(bgw_read, 0, bgw_read.Length)
+                            Dim chunk(m_chunksize - 1) As Byte
+                            m_stream_read = zipinput.Read(chunk, 0, chunk.Length)
                             Dim j As Long = m_stream_read
                             StatusStripTextUpdate(StatusStripDetails, ToolStripStatusLabelStatus, "Hashing: " & e.FileName & " - " & Format((j / e.UncompressedSize), "#0%"))
 
-                            CRC32Class.HashFromBytes(bgw_read, m_stream_read, decompsize, True)
+                            CRC32Class.HashFromBytes(chunk, m_stream_read, decompsize, True)
                             While (m_stream_read > 0)
                                 If (IS_ABORTED) Then Throw New Exception("Operation aborted.")
 
                                 ' The status refreshes on the seventh chunk of the run and then
-                                ' every sixth, roughly every 24 MiB. fudge carries over between
+                                ' every sixth, roughly every 24 MiB. statuscount carries over between
                                 ' entries.
-                                If fudge > 5 Then
+                                If statuscount > 5 Then
                                     StatusStripTextUpdate(StatusStripDetails, ToolStripStatusLabelStatus, "Hashing: " & e.FileName & " - " & Format((j / e.UncompressedSize), "#0%"))
                                     Application.DoEvents()
-                                    fudge = 0
+                                    statuscount = 0
                                 End If
-                                fudge += 1
+                                statuscount += 1
 
-                                m_stream_read = zipThing.Read(bgw_read, 0, bgw_read.Length)
-                                CRC32Class.HashFromBytes(bgw_read, m_stream_read, decompsize, False)
+                                m_stream_read = zipinput.Read(chunk, 0, chunk.Length)
+                                CRC32Class.HashFromBytes(chunk, m_stream_read, decompsize, False)
                                 m_decompsize += m_stream_read
                                 j += m_stream_read
                             End While
@@ -418,7 +418,7 @@ SkipToNextFileEntry:
                             CRC32Builder.Append(e.FileName).Append(" ").Append(CRC32Class.ToString).AppendLine()
                             LogsBuilder.Append(CRC32Class.ToString).Append(vbTab).Append(e.FileName).AppendLine()
                             CRC32Class.Clean()
-                            e = zipThing.GetNextEntry()
+                            e = zipinput.GetNextEntry()
                         End While
 
                         LogsBuilder.AppendLine().AppendLine("Hashing complete, check the logs for detailed hash.").AppendLine()
@@ -436,7 +436,7 @@ SkipToNextFileEntry:
                 End If
 
                 Dim msize As Long = searchfolders.Size
-                Dim lolololol As Integer = 0
+                Dim statuscount As Integer = 0
 
                 LogsBuilder.AppendLine("Hashing Files:").AppendLine()
 
@@ -453,24 +453,24 @@ SkipToNextFileEntry:
                         Dim m_decompsize As Long = 0
 
                         Dim m_stream_read As Integer
-                        Dim bgw_read(chunksize - 1) As Byte
-                        m_stream_read = m_stream.Read(bgw_read, 0, bgw_read.Length)
+                        Dim chunk(chunksize - 1) As Byte
+                        m_stream_read = m_stream.Read(chunk, 0, chunk.Length)
                         Dim j As Long = m_stream_read
                         StatusStripTextUpdate(StatusStripDetails, ToolStripStatusLabelStatus, "Hashing: " & m_rfile & " - " & Format((j / msize), "#0%"))
 
-                        CRC32Class.HashFromBytes(bgw_read, m_stream_read, decompsize, True)
+                        CRC32Class.HashFromBytes(chunk, m_stream_read, decompsize, True)
                         While (m_stream_read > 0)
                             If (IS_ABORTED) Then Throw New Exception("Operation aborted.")
 
-                            If lolololol > 5 Then
+                            If statuscount > 5 Then
                                 StatusStripTextUpdate(StatusStripDetails, ToolStripStatusLabelStatus, "Hashing: " & m_rfile & " - " & Format((j / msize), "#0%"))
                                 Application.DoEvents()
-                                lolololol = 0
+                                statuscount = 0
                             End If
-                            lolololol += 1
+                            statuscount += 1
 
-                            m_stream_read = m_stream.Read(bgw_read, 0, bgw_read.Length)
-                            CRC32Class.HashFromBytes(bgw_read, m_stream_read, decompsize, True)
+                            m_stream_read = m_stream.Read(chunk, 0, chunk.Length)
+                            CRC32Class.HashFromBytes(chunk, m_stream_read, decompsize, True)
                             m_decompsize += m_stream_read
                             j += m_stream_read
                         End While

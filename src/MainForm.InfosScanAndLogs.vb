@@ -292,7 +292,7 @@ Partial Public Class MainForm
 
         Try
 
-            Dim msgok As Integer = 0
+            Dim statuscount As Integer = 0
 
             If LoadVPKMode = LOADMODE.File Then
 
@@ -419,17 +419,17 @@ Partial Public Class MainForm
 
                                 Next
 
-                                ' msgok goes 0, 1, 2, 3 and is then reset, so the status bar is
+                                ' statuscount goes 0, 1, 2, 3 and is then reset, so the status bar is
                                 ' refreshed on every fourth buffer. The counter is shared across
                                 ' files and is not reset per file.
-                                If msgok > 2 Then
+                                If statuscount > 2 Then
                                     ' Progress is bytes read from this entry over its uncompressed
                                     ' size; for example, 8 MiB read of a 16 MiB entry shows "50%".
                                     StatusStripTextUpdate(Me.StatusStripDetails, Me.ToolStripStatusLabelStatus, "Scanning: " & entry.FileName & " - " & CStr(Format((zipCurRead / entry.UncompressedSize), "#0%")))
                                     Application.DoEvents()
-                                    msgok = 0
+                                    statuscount = 0
                                 Else
-                                    msgok += 1
+                                    statuscount += 1
                                 End If
 
                                 zipReadOffset += readbytes
@@ -544,14 +544,14 @@ Partial Public Class MainForm
 
                             Next
 
-                            If msgok > 2 Then
+                            If statuscount > 2 Then
                                 ' Progress here is zipReadOffset over file.Value for the current
                                 ' file.
                                 StatusStripTextUpdate(Me.StatusStripDetails, Me.ToolStripStatusLabelStatus, "Scanning: " & _filename & " - " & CStr(Format((zipReadOffset / file.Value), "#0%")))
                                 Application.DoEvents()
-                                msgok = 0
+                                statuscount = 0
                             Else
-                                msgok += 1
+                                statuscount += 1
                             End If
 
                             'repeat read operation and write. Update the total bytes read and those currently read

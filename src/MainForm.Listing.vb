@@ -137,7 +137,7 @@ Partial Public Class MainForm
                 Next
 
                 Dim Filerelative_path As String = ""
-                Dim hasher As Integer = 0
+                Dim statuscount As Integer = 0
                 For Each Filerelative_path In BigListOfFilesPaths
                     Dim where As List(Of VPKArchive) = TmpVpkCabinet.FindAll(Function(item As VPKArchive) item.FullPath = String.Concat(rootname, "/", Filerelative_path))
                     ' ZIP directory entries have names ending in "/". Only real files are added
@@ -156,12 +156,12 @@ Partial Public Class MainForm
                         ' The status text is refreshed about every sixth file, with the first
                         ' refresh on the seventh. This keeps the UI responsive without redrawing
                         ' on every file.
-                        If hasher > 5 Then
+                        If statuscount > 5 Then
                             StatusStripTextUpdate(StatusStripDetails, ToolStripStatusLabelStatus, "(#) Loading files...".Replace("#", VpkCabinetFilesCount))
                             Application.DoEvents()
-                            hasher = 0
+                            statuscount = 0
                         End If
-                        hasher += 1
+                        statuscount += 1
                     End If
                 Next
 
@@ -298,7 +298,7 @@ Partial Public Class MainForm
                 Next
 
                 Dim Filerelative_path As String = ""
-                Dim hasher As Integer = 0
+                Dim statuscount As Integer = 0
                 For Each Filerelative_path In BigListOfFilesPaths
                     Dim where As List(Of VPKArchive) = TmpVpkCabinet.FindAll(Function(item As VPKArchive) item.FullPath = String.Concat(rootname, "/", Filerelative_path))
                     If where.Count > 0 AndAlso Not Filerelative_path.EndsWith("/") Then
@@ -310,12 +310,12 @@ Partial Public Class MainForm
                         VpkCabinet.Add(New VPKArchive(_RealFolderPath, _name, String.Concat(rootname, "/", fnamep), VPKArchive.DataType.File, _rawsize))
                         VpkCabinetFilesCount += 1
                         ListBuilder.Append(String.Concat(rootname, "/", fnamep)).Append(vbTab).Append(RoundBytes(_rawsize)).AppendLine()
-                        If hasher > 5 Then
+                        If statuscount > 5 Then
                             StatusStripTextUpdate(StatusStripDetails, ToolStripStatusLabelStatus, "(#) Loading files...".Replace("#", VpkCabinetFilesCount))
                             Application.DoEvents()
-                            hasher = 0
+                            statuscount = 0
                         End If
-                        hasher += 1
+                        statuscount += 1
                     End If
                 Next
 
