@@ -112,7 +112,7 @@ Public Class FTPForm
         NumericUpDownPort.Value = Val(m_hostport)
         ' m_buffer is in KiB. For example, "512" gives 524,288 bytes, and 0 or non-numeric text
         ' gives 4 MiB.
-        buffer = If(Val(m_buffer) > 0, Val(m_buffer) * 1024, 1024 * 1024 * 4) '4 Megabytes Stream buffer
+        buffer = If(Val(m_buffer) > 0, Val(m_buffer) * 1024, buffersize) '4 Megabytes Stream buffer
         ButtonCancel.Enabled = True
         UpdateText("...")
         ComboBoxUploadToPath.Items.Clear()

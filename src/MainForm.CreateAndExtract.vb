@@ -281,8 +281,8 @@ Partial Public Class MainForm
             For Each entry As KeyValuePair(Of String, Long) In searchfolders.Files
                 _totalsize += entry.Value
             Next
-            ' 1024 * 1024 * 4 = 4,194,304 bytes per read.
-            _bufferSize = 1024 * 1024 * 4
+            ' Each read takes up to buffersize (4,194,304) bytes.
+            _bufferSize = buffersize
             DeleteFiles({outfile})
             LogsBuilder.AppendLine("Creating Full VPK...")
             Using takeOutput As New ZipOutputStream(outfile)
@@ -453,7 +453,7 @@ Partial Public Class MainForm
             Dim _bufferSize As Integer
             Dim totalRead As Long = 0
             Dim Interval As Integer = 0
-            _bufferSize = 1024 * 1024 * 4
+            _bufferSize = buffersize
             If Not Directory.Exists(outdir) Then Directory.CreateDirectory(outdir)
             ' The trailing separator is normalised to exactly one, so the StartsWith check below
             ' rejects sibling folders: with outdir "C:\out\Game", a target of "C:\out\GameX\a.bin"

@@ -72,8 +72,8 @@ Partial Public Class MainForm
                 Dim m_chunksize As Integer
                 Dim m_decompsize As Long = 0
                 Dim statuscount As Integer = 0
-                ' 4194304 bytes is 4 MiB, the read buffer size per chunk.
-                m_chunksize = 4194304
+                ' buffersize, 4 MiB, is the read buffer size per chunk.
+                m_chunksize = buffersize
 
                 If Not Directory.Exists(outdir) Then Directory.CreateDirectory(outdir)
 
@@ -180,7 +180,7 @@ SkipToNextFileEntry:
                 Dim m_chunksize As Integer
                 Dim m_decompsize As Long = 0
                 Dim statuscount As Integer = 0
-                m_chunksize = 4194304
+                m_chunksize = buffersize
 
                 Using m_stream As New IO.FileStream(VPKFile, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.Read)
                     Using zipinput As New ZipInputStream(m_stream, False)
@@ -374,7 +374,7 @@ SkipToNextFileEntry:
             If (LoadVPKMode = LOADMODE.File) Then
                 Dim m_decompsize As Long = 0
                 Dim statuscount As Integer = 0
-                Dim m_chunksize As Integer = 4194304
+                Dim m_chunksize As Integer = buffersize
 
                 Using m_stream As New IO.FileStream(VPKFile, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.Read)
                     Using zipinput As New Ionic.Zip.ZipInputStream(m_stream, False)
@@ -440,7 +440,7 @@ SkipToNextFileEntry:
 
                 LogsBuilder.AppendLine("Hashing Files:").AppendLine()
 
-                Dim chunksize As Integer = 4194304
+                Dim chunksize As Integer = buffersize
 
                 For Each it In searchfolders.Files
                     ' Strips the folder prefix and its separator: "C:\pak\maps\a.bsp" under

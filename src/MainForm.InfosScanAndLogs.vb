@@ -302,7 +302,7 @@ Partial Public Class MainForm
                 ' Each read pulls up to 4 MiB (4096 * 1024 = 4,194,304 bytes), so with the
                 ' every-fourth-pass status update below, progress text changes about once per 16
                 ' MiB scanned.
-                Dim bufferSize As Integer = 4096 * 1024
+                Dim bufferSize As Integer = Functions.buffersize
 
                 Using zStr = New FileStream(VPKFile, FileMode.Open, FileAccess.Read, FileShare.Read)
 
@@ -486,7 +486,7 @@ Partial Public Class MainForm
                     Using zStr = New FileStream(file.Key, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
 
                         Dim zipReadOffset As Long = 0
-                        Dim bufferSize As Integer = 4096 * 1024
+                        Dim bufferSize As Integer = Functions.buffersize
                         Dim buffer() As Byte
                         ReDim buffer(bufferSize - 1)
                         Dim readbytes As Integer = zStr.Read(buffer, 0, buffer.Length)
