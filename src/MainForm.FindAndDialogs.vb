@@ -160,13 +160,10 @@ Partial Public Class MainForm
 #End Region
 
     Private Sub FTPToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FTPToolStripMenuItem.Click
-        ' The names do not match the controls they hold: TreeView_AllowDrop holds the form's value
-        ' and Form_AllowDrop holds the split container's. The restore lines below still give each
-        ' control its own saved value, so change both sides together.
-        Dim TreeView_AllowDrop As Boolean = Me.AllowDrop,
+        Dim Form_AllowDrop As Boolean = Me.AllowDrop,
                 ListView_AllowDrop As Boolean = ListViewFiles.AllowDrop,
-                SplitContainer_AllowDrop As Boolean = TreeViewDirs.AllowDrop,
-                Form_AllowDrop As Boolean = SplitContainer1.AllowDrop
+                TreeView_AllowDrop As Boolean = TreeViewDirs.AllowDrop,
+                SplitContainer_AllowDrop As Boolean = SplitContainer1.AllowDrop
 
         ' Dropping is turned off on all four targets while the modal dialog is open. Afterwards
         ' each one is set back to its saved value.
@@ -176,9 +173,9 @@ Partial Public Class MainForm
         ListViewFiles.AllowDrop = False
 
         FTPForm.ShowDialog()
-        Me.AllowDrop = TreeView_AllowDrop
-        SplitContainer1.AllowDrop = Form_AllowDrop
-        TreeViewDirs.AllowDrop = SplitContainer_AllowDrop
+        Me.AllowDrop = Form_AllowDrop
+        SplitContainer1.AllowDrop = SplitContainer_AllowDrop
+        TreeViewDirs.AllowDrop = TreeView_AllowDrop
         ListViewFiles.AllowDrop = ListView_AllowDrop
 
         Me.Opacity = 1
@@ -226,10 +223,10 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub RenameToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RenameToolStripMenuItem.Click
-        Dim TreeView_AllowDrop As Boolean = Me.AllowDrop,
+        Dim Form_AllowDrop As Boolean = Me.AllowDrop,
                 ListView_AllowDrop As Boolean = ListViewFiles.AllowDrop,
-                SplitContainer_AllowDrop As Boolean = TreeViewDirs.AllowDrop,
-                Form_AllowDrop As Boolean = SplitContainer1.AllowDrop
+                TreeView_AllowDrop As Boolean = TreeViewDirs.AllowDrop,
+                SplitContainer_AllowDrop As Boolean = SplitContainer1.AllowDrop
 
         Me.AllowDrop = False
         SplitContainer1.AllowDrop = False
@@ -239,17 +236,17 @@ Partial Public Class MainForm
         RenamerForm.ShowDialog()
 
 
-        Me.AllowDrop = TreeView_AllowDrop
-        SplitContainer1.AllowDrop = Form_AllowDrop
-        TreeViewDirs.AllowDrop = SplitContainer_AllowDrop
+        Me.AllowDrop = Form_AllowDrop
+        SplitContainer1.AllowDrop = SplitContainer_AllowDrop
+        TreeViewDirs.AllowDrop = TreeView_AllowDrop
         ListViewFiles.AllowDrop = ListView_AllowDrop
     End Sub
 
     Private Sub FTPTransferToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FTPTransferToolStripMenuItem.Click
-        Dim TreeView_AllowDrop As Boolean = Me.AllowDrop,
+        Dim Form_AllowDrop As Boolean = Me.AllowDrop,
                 ListView_AllowDrop As Boolean = ListViewFiles.AllowDrop,
-                SplitContainer_AllowDrop As Boolean = TreeViewDirs.AllowDrop,
-                Form_AllowDrop As Boolean = SplitContainer1.AllowDrop
+                TreeView_AllowDrop As Boolean = TreeViewDirs.AllowDrop,
+                SplitContainer_AllowDrop As Boolean = SplitContainer1.AllowDrop
 
         Me.AllowDrop = False
         SplitContainer1.AllowDrop = False
@@ -258,9 +255,9 @@ Partial Public Class MainForm
 
         FTPForm.ShowDialog()
 
-        Me.AllowDrop = TreeView_AllowDrop
-        SplitContainer1.AllowDrop = Form_AllowDrop
-        TreeViewDirs.AllowDrop = SplitContainer_AllowDrop
+        Me.AllowDrop = Form_AllowDrop
+        SplitContainer1.AllowDrop = SplitContainer_AllowDrop
+        TreeViewDirs.AllowDrop = TreeView_AllowDrop
         ListViewFiles.AllowDrop = ListView_AllowDrop
 
     End Sub
@@ -340,10 +337,10 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub RenameToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RenameToolStripMenuItem1.Click
-        Dim TreeView_AllowDrop As Boolean = Me.AllowDrop,
+        Dim Form_AllowDrop As Boolean = Me.AllowDrop,
                 ListView_AllowDrop As Boolean = ListViewFiles.AllowDrop,
-                SplitContainer_AllowDrop As Boolean = TreeViewDirs.AllowDrop,
-                Form_AllowDrop As Boolean = SplitContainer1.AllowDrop
+                TreeView_AllowDrop As Boolean = TreeViewDirs.AllowDrop,
+                SplitContainer_AllowDrop As Boolean = SplitContainer1.AllowDrop
 
         Me.AllowDrop = False
         SplitContainer1.AllowDrop = False
@@ -352,9 +349,9 @@ Partial Public Class MainForm
 
         RenamerForm.ShowDialog()
 
-        Me.AllowDrop = TreeView_AllowDrop
-        SplitContainer1.AllowDrop = Form_AllowDrop
-        TreeViewDirs.AllowDrop = SplitContainer_AllowDrop
+        Me.AllowDrop = Form_AllowDrop
+        SplitContainer1.AllowDrop = SplitContainer_AllowDrop
+        TreeViewDirs.AllowDrop = TreeView_AllowDrop
         ListViewFiles.AllowDrop = ListView_AllowDrop
     End Sub
 
