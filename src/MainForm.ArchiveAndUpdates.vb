@@ -291,18 +291,18 @@ Partial Public Class MainForm
         Try
             livearea_background = ""
             startup_image = ""
-            Dim dox As New XmlDocument
-            dox.XmlResolver = Nothing
+            Dim xmldoc As New XmlDocument
+            xmldoc.XmlResolver = Nothing
             Dim ms As New IO.MemoryStream(XML)
-            dox.Load(ms)
-            Dim node_livearea_background As XmlNodeList = dox.GetElementsByTagName("livearea-background")
+            xmldoc.Load(ms)
+            Dim node_livearea_background As XmlNodeList = xmldoc.GetElementsByTagName("livearea-background")
             livearea_background = If(node_livearea_background.Count > 0, node_livearea_background.Item(0).InnerText, "")
-            Dim node_startup_image As XmlNodeList = dox.GetElementsByTagName("gate")
+            Dim node_startup_image As XmlNodeList = xmldoc.GetElementsByTagName("gate")
             startup_image = If(node_startup_image.Count > 0, node_startup_image.Item(0).InnerText, "")
             Try
-                Dim node_image As XmlNodeList = dox.GetElementsByTagName("lang")
+                Dim node_image As XmlNodeList = xmldoc.GetElementsByTagName("lang")
                 If node_image.Count > 0 Then
-                    livearea_background = dox.GetElementsByTagName("image").Item(0).InnerText.Replace(dox.GetElementsByTagName("lang").Item(0).InnerText, "").Replace(vbNullChar, "").Trim
+                    livearea_background = xmldoc.GetElementsByTagName("image").Item(0).InnerText.Replace(xmldoc.GetElementsByTagName("lang").Item(0).InnerText, "").Replace(vbNullChar, "").Trim
                 End If
             Catch ex As Exception
             End Try
@@ -310,7 +310,7 @@ Partial Public Class MainForm
         End Try
     End Sub
 
-    Private Sub CreateVPKInstallerToolStripMenuItemm_Click(sender As System.Object, e As System.EventArgs) Handles CreateVPKInstallerToolStripMenuItem.Click, ButtonCreate.Click
+    Private Sub CreateVPKInstallerToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles CreateVPKInstallerToolStripMenuItem.Click, ButtonCreate.Click
         If Publicers.IS_ERROR Then Exit Sub
         If Not Directory.Exists(Publicers.VPKFolder) AndAlso Publicers.CreateVpkMode = Publicers.CREATEMODE.Full Then
             MessageBox.Show("Full VPK creation supports only folders mode!", "Confirmation", MessageBoxButtons.OK, MessageBoxIcon.Warning)

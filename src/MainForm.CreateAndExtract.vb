@@ -178,41 +178,41 @@ Partial Public Class MainForm
                                     .CompressionLevel = Ionic.Zlib.CompressionLevel.BestCompression
                                     .CompressionMethod = CompressionMethod.Deflate
                                 End If
-                                Dim GetEntryName As String = ""
+                                Dim entryname As String = ""
 
                                 For Each entry As KeyValuePair(Of String, Long) In searchfolders.Files
                                     ' The entry name is the path relative to VPKFolder, with the
                                     ' leading separator dropped. For example,
                                     ' "C:\games\ABC\sce_sys\icon0.png" with VPKFolder
                                     ' "C:\games\ABC" gives "sce_sys\icon0.png".
-                                    GetEntryName = entry.Key.Replace(VPKFolder, "").Substring(1)
+                                    entryname = entry.Key.Replace(VPKFolder, "").Substring(1)
                                     ' Entries whose relative name comes out empty are skipped.
-                                    If GetEntryName = "" Then Continue For
-                                    If GetEntryName.ToLower = "eboot.bin" Then
+                                    If entryname = "" Then Continue For
+                                    If entryname.ToLower = "eboot.bin" Then
                                         ' AddEntry on a name already in the archive would fail, so
                                         ' a repeated relative name is added only once.
-                                        If Not .ContainsEntry(GetEntryName) Then
-                                            .AddEntry(GetEntryName, ReadBytesFromFile(Nothing, entry.Key))
+                                        If Not .ContainsEntry(entryname) Then
+                                            .AddEntry(entryname, ReadBytesFromFile(Nothing, entry.Key))
                                         End If
-                                    ElseIf GetEntryName.ToLower = "sce_sys/param.sfo".Replace("/", Path.DirectorySeparatorChar) Then
-                                        If Not .ContainsEntry(GetEntryName) Then
-                                            .AddEntry(GetEntryName, ReadBytesFromFile(Nothing, entry.Key))
+                                    ElseIf entryname.ToLower = "sce_sys/param.sfo".Replace("/", Path.DirectorySeparatorChar) Then
+                                        If Not .ContainsEntry(entryname) Then
+                                            .AddEntry(entryname, ReadBytesFromFile(Nothing, entry.Key))
                                         End If
-                                    ElseIf GetEntryName.ToLower = "sce_sys/icon0.png".Replace("/", Path.DirectorySeparatorChar) Then
-                                        If Not .ContainsEntry(GetEntryName) Then
-                                            .AddEntry(GetEntryName, ReadBytesFromFile(Nothing, entry.Key))
+                                    ElseIf entryname.ToLower = "sce_sys/icon0.png".Replace("/", Path.DirectorySeparatorChar) Then
+                                        If Not .ContainsEntry(entryname) Then
+                                            .AddEntry(entryname, ReadBytesFromFile(Nothing, entry.Key))
                                         End If
-                                    ElseIf GetEntryName.ToLower.Contains("mai_moe/".Replace("/", Path.DirectorySeparatorChar)) Then
-                                        If Not .ContainsEntry(GetEntryName) Then
-                                            .AddEntry(GetEntryName, ReadBytesFromFile(Nothing, entry.Key))
+                                    ElseIf entryname.ToLower.Contains("mai_moe/".Replace("/", Path.DirectorySeparatorChar)) Then
+                                        If Not .ContainsEntry(entryname) Then
+                                            .AddEntry(entryname, ReadBytesFromFile(Nothing, entry.Key))
                                         End If
-                                    ElseIf GetEntryName.ToLower.Contains("sce_module/".Replace("/", Path.DirectorySeparatorChar)) Then
-                                        If Not .ContainsEntry(GetEntryName) Then
-                                            .AddEntry(GetEntryName, ReadBytesFromFile(Nothing, entry.Key))
+                                    ElseIf entryname.ToLower.Contains("sce_module/".Replace("/", Path.DirectorySeparatorChar)) Then
+                                        If Not .ContainsEntry(entryname) Then
+                                            .AddEntry(entryname, ReadBytesFromFile(Nothing, entry.Key))
                                         End If
-                                    ElseIf GetEntryName.ToLower.Contains("sce_sys/livearea/".Replace("/", Path.DirectorySeparatorChar)) Then
-                                        If Not .ContainsEntry(GetEntryName) Then
-                                            .AddEntry(GetEntryName, ReadBytesFromFile(Nothing, entry.Key))
+                                    ElseIf entryname.ToLower.Contains("sce_sys/livearea/".Replace("/", Path.DirectorySeparatorChar)) Then
+                                        If Not .ContainsEntry(entryname) Then
+                                            .AddEntry(entryname, ReadBytesFromFile(Nothing, entry.Key))
                                         End If
                                     End If
                                 Next
@@ -310,11 +310,11 @@ Partial Public Class MainForm
                 takeOutput.Encryption = EncryptionAlgorithm.None
                 takeOutput.Comment = "CREATED BY VPKVIEWER (C) QUABETOR 2016"
 
-                Dim GetEntryName As String
+                Dim entryname As String
                 For Each entry As KeyValuePair(Of String, Long) In searchfolders.Files
-                    GetEntryName = entry.Key.Replace(VPKFolder, "").Substring(1)
+                    entryname = entry.Key.Replace(VPKFolder, "").Substring(1)
                     ' Everything written until the next PutNextEntry belongs to this entry.
-                    takeOutput.PutNextEntry(GetEntryName)
+                    takeOutput.PutNextEntry(entryname)
                     Using _stream As New FileStream(entry.Key, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
                         Dim _buffer As Byte() = New Byte(_bufferSize - 1) {}
                         If entry.Value < _bufferSize Then
@@ -331,7 +331,7 @@ Partial Public Class MainForm
                             ' below and only logged, so the partial output file stays on disk.
                             If IS_ABORTED Then Throw New Exception("Operation aborted.")
                             takeOutput.Write(_buffer, 0, _bytesRead)
-                            StatusStripTextUpdate(Me.StatusStripDetails, Me.ToolStripStatusLabelStatus, "Creating Full VPK: " & GetEntryName & " - " & Format(_totalRead / _totalsize, "#0%"))
+                            StatusStripTextUpdate(Me.StatusStripDetails, Me.ToolStripStatusLabelStatus, "Creating Full VPK: " & entryname & " - " & Format(_totalRead / _totalsize, "#0%"))
                             Application.DoEvents()
                             _bytesRead = _stream.Read(_buffer, 0, _buffer.Length)
                             _totalRead += _bytesRead

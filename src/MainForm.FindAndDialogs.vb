@@ -389,18 +389,18 @@ Partial Public Class MainForm
                 LS.Append(FormatString("FILE TYPE", 20) & " : ").Append(If(m_apptype <> "", m_apptype, "UNKNOWN")).AppendLine()
 
                 If m_comment IsNot Nothing AndAlso m_comment <> "" Then
-                    Dim mm As Boolean = False
+                    Dim added As Boolean = False
                     ' Lines are split on CR only, and Trim then removes the LF left over from
                     ' CRLF. NUL and quote characters are stripped, and blank lines are dropped.
                     For Each l As String In m_comment.Split(ControlChars.Cr)
                         l = l.Trim.Replace(ControlChars.NullChar, "").Replace(ControlChars.Quote, "")
                         If (l <> "") Then
-                            If Not mm Then
+                            If Not added Then
                                 ' The first non-blank line gets the COMMENT label. Later lines use
                                 ' three spaces in place of " : " so they line up under the first
                                 ' value.
                                 LS.Append(FormatString("COMMENT", 20) & " : ").Append(If(l <> "", l, "N/A")).AppendLine()
-                                mm = True
+                                added = True
                             Else
                                 LS.Append(FormatString("", 20) & "   ").Append(l).AppendLine()
                             End If
@@ -418,8 +418,8 @@ Partial Public Class MainForm
                 LS.AppendLine()
                 LS.AppendLine("****************************************************").AppendLine()
 
-                Using coco As New Form
-                    With coco
+                Using newWindow As New Form
+                    With newWindow
                         .Icon = Me.Icon
                         .Text = "Infos"
                         .StartPosition = FormStartPosition.CenterParent
