@@ -103,11 +103,11 @@ Public Class RenamerForm
     ''' TextChanged is handled as well as SelectedIndexChanged, so typing a template also updates
     ''' the preview.
     ''' </summary>
-    Private Sub ComboBoxFormatName_TextChanged(sender As System.Object, e As System.EventArgs) Handles ComboBoxFormatProfile.TextChanged
+    Private Sub ComboBoxFormatProfile_TextChanged(sender As System.Object, e As System.EventArgs) Handles ComboBoxFormatProfile.TextChanged
         Preview()
     End Sub
 
-    Private Sub ComboBoxFormatName_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles ComboBoxFormatProfile.SelectedIndexChanged
+    Private Sub ComboBoxFormatProfile_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles ComboBoxFormatProfile.SelectedIndexChanged
         Preview()
     End Sub
 
@@ -283,27 +283,27 @@ Public Class RenamerForm
     Public Function trimSPCharacters(ByVal str As String, ByVal replacewith As String)
 
         ' These are the characters Windows forbids in file names, plus NUL.
-        Dim weirdstrings() As String = New String() {"\", "/", "|", ":", "*", Chr(34), "<", ">", "?", vbNullChar}
+        Dim reservedchars() As String = New String() {"\", "/", "|", ":", "*", Chr(34), "<", ">", "?", vbNullChar}
         ' Visual Basic's Replace gives Nothing for an empty text, so an empty name is returned as it is.
         If str = "" Then Return str
 
         If replacewith.Contains("|") Or replacewith.Contains(">") Then
 
-            For Each pripovet As String In replacewith.Split("|")
+            For Each rule As String In replacewith.Split("|")
 
-                pripovet = pripovet.Trim()
+                rule = rule.Trim()
 
-                If pripovet.Contains(">") Then
+                If rule.Contains(">") Then
                     ' The shortest usable rule is "a>b", which has 3 characters.
-                    If pripovet.Length > 2 Then
+                    If rule.Length > 2 Then
                         ' check if user want to remove space between words ( mySpace Name ) -> ( mySpaceName )
-                        If pripovet.Split(">")(0).ToUpper().Trim() = "%SPACE%" Then
-                            If pripovet.Split(">")(1).ToUpper().Trim() = "%NONE%" Then
+                        If rule.Split(">")(0).ToUpper().Trim() = "%SPACE%" Then
+                            If rule.Split(">")(1).ToUpper().Trim() = "%NONE%" Then
                                 str = Replace(str, " ", "")
-                            ElseIf pripovet.Split(">")(1).ToUpper().Trim() = "%SPACE%" Then
+                            ElseIf rule.Split(">")(1).ToUpper().Trim() = "%SPACE%" Then
                                 str = Replace(str, " ", " ")
                             Else
-                                str = Replace(str, " ", pripovet.Split(">")(1))
+                                str = Replace(str, " ", rule.Split(">")(1))
                             End If
                         End If
                     End If
@@ -317,8 +317,8 @@ Public Class RenamerForm
         ' If the whole text is only %NONE% or %SPACE%, every reserved character becomes a space.
         If replacewith.ToUpper().Trim() = "%NONE%" Or replacewith.ToUpper().Trim() = "%SPACE%" Then
 
-            For Each weirdchar As String In weirdstrings
-                str = str.Replace(weirdchar, " ")
+            For Each reservedchar As String In reservedchars
+                str = str.Replace(reservedchar, " ")
             Next
         Else
 
@@ -339,7 +339,7 @@ Public Class RenamerForm
                                 newChar = Replace(newChar, "%NONE%", "")
                                 newChar = Replace(newChar, "%SPACE%", " ")
 
-                                For Each txt As String In weirdstrings
+                                For Each txt As String In reservedchars
                                     str = str.Replace(txt, newChar)
                                 Next
 
@@ -355,8 +355,8 @@ Public Class RenamerForm
 
                                     ' If B holds a reserved character, every B is then removed
                                     ' again, so the rule deletes A.
-                                    For Each yoda As String In weirdstrings
-                                        If strs.Split(">")(1).Trim().Contains(yoda) Then
+                                    For Each reservedchar As String In reservedchars
+                                        If strs.Split(">")(1).Trim().Contains(reservedchar) Then
                                             str = Replace(str, strs.Split(">")(1), "")
                                         End If
                                     Next
@@ -372,7 +372,7 @@ Public Class RenamerForm
                 If replacewith.Trim() <> "" Then
                     ' Text with no "|" or ">" replaces every reserved character. For example, "-"
                     ' turns "A:B" into "A-B".
-                    For Each word As String In weirdstrings
+                    For Each word As String In reservedchars
                         str = str.Replace(word, replacewith)
                     Next
                 End If
@@ -405,7 +405,7 @@ Public Class RenamerForm
                 Else
                     ' The old folder path is kept so the stored file keys can be rebased after the
                     ' rename.
-                    Dim frontslss As String = VPKFolder
+                    Dim oldfolder As String = VPKFolder
                     My.Computer.FileSystem.RenameDirectory(VPKFolder, TextBoxNewName.Text)
                     VPKFolder = IO.Path.GetDirectoryName(VPKFolder) & IO.Path.DirectorySeparatorChar & TextBoxNewName.Text
                     VPKFolder = VPKFolder.Substring(0, 1) & VPKFolder.Substring(1).Replace("\\", "\")
@@ -414,7 +414,7 @@ Public Class RenamerForm
                     ' A new dictionary is built because keys cannot be changed in place or while
                     ' enumerating. A key that repeats after rewriting makes Add throw.
                     For Each f As KeyValuePair(Of String, Long) In searchfolders.Files
-                        dicts.Add(f.Key.Replace(frontslss, VPKFolder), f.Value)
+                        dicts.Add(f.Key.Replace(oldfolder, VPKFolder), f.Value)
                     Next
                     searchfolders.Files = dicts
 
