@@ -32,7 +32,7 @@ Public Class FTPForm
     ''' Holds the FTP write stream that is currently open, so the UI thread can dispose it when an
     ''' upload is aborted.
     ''' </summary>
-    Private Ob As Object
+    Private openstream As Object
     Private Speed As String
     Private Percentage As String
     Private Uploaded As String
@@ -299,10 +299,10 @@ Public Class FTPForm
         _thread.Start()
 
         While Me.IsHandleCreated AndAlso _thread.IsAlive
-            ' Ob is the stream from the most recent OpenWrite. Disposing it breaks the transfer
+            ' openstream is the stream from the most recent OpenWrite. Disposing it breaks the transfer
             ' before the thread is aborted; before the first file there is no stream yet.
             If IS_FTPABORTED Then
-                If Ob IsNot Nothing Then Ob.Dispose()
+                If openstream IsNot Nothing Then openstream.Dispose()
                 _thread.Abort()
             End If
             Application.DoEvents()
@@ -386,7 +386,7 @@ Public Class FTPForm
 
                         LogsBuilder.AppendLine("Uploading: " & filename)
                         Using s As Stream = ftpFluent.OpenWrite(filename, FtpDataType.Binary)
-                            Ob = s
+                            openstream = s
                             ' Reallocated for each file because a smaller earlier file may have
                             ' shrunk the buffer.
                             ReDim b(buffer - 1)
@@ -453,7 +453,7 @@ Public Class FTPForm
                     Dim output As String = ComboBoxUploadToPath.Text & "/" & vpk.FullPath
                     If Not rootdir = "" Then
                         ' Replace removes every occurrence of rootdir without slashes, not only a
-                        ' leading one. Slashes are stripped here but kept for file paths at 668.
+                        ' leading one. Slashes are stripped here but kept for the file paths below.
                         output = output.Replace(rootdir.Replace("/", ""), "")
                     End If
                     FTPCreateDir(output)
@@ -508,7 +508,7 @@ Public Class FTPForm
 
                             LogsBuilder.AppendLine("Uploading: " & filename)
                             Using s As Stream = ftpFluent.OpenWrite(filename, FtpDataType.Binary)
-                                Ob = s
+                                openstream = s
                                 ReDim b(buffer - 1)
                                 Dim c As Integer = 0
 
@@ -550,19 +550,19 @@ Public Class FTPForm
 
     Private Sub ToolStripSplitButtonLog_ButtonClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripSplitButtonLog.ButtonClick
         ' Shows the log in a modal window. The Save button writes CRC32Builder, not the log.
-        Using CRC32Form As New Form()
+        Using logsForm As New Form()
             Dim logstextbox As TextBox
-            CRC32Form.Icon = Me.Icon
-            CRC32Form.Text = "Logs"
-            CRC32Form.StartPosition = FormStartPosition.CenterParent
-            CRC32Form.FormBorderStyle = FormBorderStyle.Sizable
-            CRC32Form.Size = New Size(530, 480)
-            CRC32Form.MinimumSize = New Size(400, 300)
-            CRC32Form.MaximizeBox = False
-            CRC32Form.MinimizeBox = False
-            CRC32Form.Font = New Font("Courier New", 8.25)
-            CRC32Form.ShowInTaskbar = False
-            CRC32Form.AutoScaleMode = AutoScaleMode.Font
+            logsForm.Icon = Me.Icon
+            logsForm.Text = "Logs"
+            logsForm.StartPosition = FormStartPosition.CenterParent
+            logsForm.FormBorderStyle = FormBorderStyle.Sizable
+            logsForm.Size = New Size(530, 480)
+            logsForm.MinimumSize = New Size(400, 300)
+            logsForm.MaximizeBox = False
+            logsForm.MinimizeBox = False
+            logsForm.Font = New Font("Courier New", 8.25)
+            logsForm.ShowInTaskbar = False
+            logsForm.AutoScaleMode = AutoScaleMode.Font
 
 
             logstextbox = New TextBox()
@@ -587,13 +587,13 @@ Public Class FTPForm
             SaveLogButton.Text = "Save Hash As"
             SaveLogButton.Dock = DockStyle.Bottom
             AddHandler SaveLogButton.Click, Sub() Publicers.SaveAs(Publicers.CRC32Builder.ToString)
-            CRC32Form.Controls.Add(logstextbox)
+            logsForm.Controls.Add(logstextbox)
             ' Save is offered only when hash text exists and the hash worker is not busy.
             If Not Publicers.CRC32Builder.Length <= 0 AndAlso Not Publicers.CRC32Class.IsBusy Then
-                CRC32Form.Controls.Add(SaveLogButton)
+                logsForm.Controls.Add(SaveLogButton)
             End If
-            CRC32Form.Controls.Add(CopyLogButton)
-            CRC32Form.ShowDialog()
+            logsForm.Controls.Add(CopyLogButton)
+            logsForm.ShowDialog()
         End Using
     End Sub
 
