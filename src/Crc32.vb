@@ -5,18 +5,17 @@ Public Class Crc32
     Dim table() As UInt32
 
     Public Sub New()
-        Dim poly As New UInt32()
-        poly = &HEDB88320UI
+        Dim poly As UInt32 = &HEDB88320UI
 
-        Dim temp As New UInt32()
+        Dim temp As UInt32
         table = New UInt32(255) {}
 
         ' Each entry is the CRC of one byte value after eight bit shifts.
         For i As UInt32 = 0 To table.Length - 1
-            temp = CType(i, UInt32)
+            temp = i
             For j As Integer = 8 To 1 Step -1
                 If ((temp And 1) = 1) Then
-                    temp = CType(((temp >> 1) Xor poly), UInt32)
+                    temp = (temp >> 1) Xor poly
                 Else
                     temp >>= 1
                 End If
@@ -31,14 +30,13 @@ Public Class Crc32
         Dim crc As UInt32 = 4294967295UI
         For i As Integer = 0 To bytes.Length - 1
             Dim index As Byte = CType(((crc) And &HFF) Xor bytes(i), Byte)
-            crc = CType(((crc >> 8) Xor table(index)), UInt32)
+            crc = (crc >> 8) Xor table(index)
         Next
         Return Not crc
     End Function
     Public Function ComputeChecksumStr(ByVal bytes As Byte()) As String
         ' X8 always gives eight uppercase hex digits, keeping leading zeros.
-        Dim str As String = String.Format("{0:X8}", ComputeChecksum(bytes))
-        Return str
+        Return String.Format("{0:X8}", ComputeChecksum(bytes))
     End Function
 
 End Class

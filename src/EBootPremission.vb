@@ -7,48 +7,44 @@ Imports System.IO
 Class EBOOTPremission
     Public Sub New(ByVal ebootbyte() As Byte)
         Dim strvers As String
-        Dim intvers As Boolean
-        Dim stramvers As String
+        Dim extended As Boolean
         Using stream As New MemoryStream(ebootbyte)
             stream.Seek(&H80, SeekOrigin.Begin)
             ' Hex drops leading zeros, so the bytes 02 00 00 00 00 00 00 2F read big-endian give
             ' "20000000000002F", the string matched below.
             strvers = Hex(ReadInt64(stream))
 
-            stramvers = strvers.ToUpper
-            Select Case stramvers
+            Select Case strvers.ToUpper
 
                 Case "20000000000002F"
-                    intvers = False
+                    extended = False
 
                 Case Else
-                    intvers = True
+                    extended = True
 
             End Select
         End Using
-        m_ExtendedPermissions = intvers
-        Permissions = If(intvers, "UNSAFE: ( UnRestricted APIs ~ FileSystem\Partitions Can Be Modified! )", "SAFE: ( Restricted APIs ~ FileSystem\Partitions Can't Be Modified. )")
+        m_ExtendedPermissions = extended
+        Permissions = If(extended, "UNSAFE: ( UnRestricted APIs ~ FileSystem\Partitions Can Be Modified! )", "SAFE: ( Restricted APIs ~ FileSystem\Partitions Can't Be Modified. )")
     End Sub
     Public Sub New(ByVal ebootfile As String)
         Dim strvers As String
-        Dim intvers As Boolean
-        Dim stramvers As String
+        Dim extended As Boolean
         Using stream As New FileStream(ebootfile, FileMode.Open, FileAccess.Read, FileShare.Read)
             stream.Seek(&H80, SeekOrigin.Begin)
             strvers = Hex(ReadInt64(stream))
 
-            stramvers = strvers.ToUpper
-            Select Case stramvers
+            Select Case strvers.ToUpper
                 Case "20000000000002F"
-                    intvers = False
+                    extended = False
 
                 Case Else
-                    intvers = True
+                    extended = True
 
             End Select
         End Using
-        m_ExtendedPermissions = intvers
-        Permissions = If(intvers, "UNSAFE: ( UnRestricted APIs ~ FileSystem\Partitions Can Be Modified! )", "SAFE: ( Restricted APIs ~ FileSystem\Partitions Can't Be Modified. )")
+        m_ExtendedPermissions = extended
+        Permissions = If(extended, "UNSAFE: ( UnRestricted APIs ~ FileSystem\Partitions Can Be Modified! )", "SAFE: ( Restricted APIs ~ FileSystem\Partitions Can't Be Modified. )")
     End Sub
     ''' <summary>
     ''' Rewrites only the first byte at 0x80. Writing 1 makes the constructor report extended

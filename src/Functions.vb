@@ -248,16 +248,14 @@ Module Functions
     Public Function ImageToIcon(Img As Image, Optional xDpi As Single = 0, Optional yDpi As Single = 0) As Icon
         If Not Img Is Nothing Then
             Try
-                Dim _smallIcon As Image = Img
-                Using objSmallIcon As New Bitmap(_smallIcon)
+                Using objSmallIcon As New Bitmap(Img)
                     ' DPI is set only when at least one value is non-zero. Any failure returns
                     ' Nothing.
                     If xDpi <> 0 Or yDpi <> 0 Then
                         objSmallIcon.SetResolution(xDpi, yDpi)
                     End If
                     Dim hIcon As IntPtr = objSmallIcon.GetHicon()
-                    Dim _Icon As Icon = Icon.FromHandle(hIcon)
-                    Return _Icon
+                    Return Icon.FromHandle(hIcon)
                 End Using
             Catch
             End Try
@@ -268,8 +266,7 @@ Module Functions
 
     Public Function GetImage(fbytes As Byte()) As Image
         If Not fbytes Is Nothing Then
-            Dim img As Image = BytesToImage(fbytes)
-            Return img
+            Return BytesToImage(fbytes)
         End If
 
         Return Nothing
@@ -617,8 +614,7 @@ Module Functions
     End Function
 
     Public Function ProcessChunk(ByVal buffer As Byte(), bytesRead As Integer, findbytes As Byte()) As Long
-        Dim _result As Long = FindByte(buffer, findbytes, bytesRead)
-        Return _result
+        Return FindByte(buffer, findbytes, bytesRead)
     End Function
 
     Public Function FindByte(src As Byte(), findvalue As Byte(), bytesRead As Long) As Long

@@ -125,11 +125,9 @@ Partial Public Class MainForm
 
     Private Function ReadCommentFromVPK(ByVal infile As String) As String
         Try
-            Dim comment As String
             Using zip As ZipFile = New ZipFile(infile)
-                comment = zip.Comment
+                Return zip.Comment
             End Using
-            Return comment
         Catch ex As Exception
             Return Nothing
         End Try

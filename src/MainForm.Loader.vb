@@ -134,10 +134,9 @@ Partial Public Class MainForm
                     ' The permission parser runs only on an eboot longer than 144 bytes; for a
                     ' shorter one, m_safe keeps its previous value.
                     If m_VPKDataByte.EBOOT.Length > 144 Then
-                        Dim buffer As Byte() = m_VPKDataByte.EBOOT
                         ' Only the first ":"-separated field is kept; a string with no colon is
                         ' kept whole.
-                        Dim permissions() As String = New EBOOTPremission(buffer).Permissions.Split(":")
+                        Dim permissions() As String = New EBOOTPremission(m_VPKDataByte.EBOOT).Permissions.Split(":")
                         m_safe = permissions(0)
                     End If
                 End If
@@ -273,8 +272,7 @@ Partial Public Class MainForm
             'EBOOT Permission
             If m_VPKDataByte.EBOOT IsNot Nothing Then
                 If m_VPKDataByte.EBOOT.Length > 144 Then
-                    Dim buffer As Byte() = m_VPKDataByte.EBOOT
-                    Dim permissions() As String = New EBOOTPremission(buffer).Permissions.Split(":")
+                    Dim permissions() As String = New EBOOTPremission(m_VPKDataByte.EBOOT).Permissions.Split(":")
                     m_safe = permissions(0)
                 End If
             End If
