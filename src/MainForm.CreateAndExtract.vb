@@ -285,36 +285,36 @@ Partial Public Class MainForm
             _bufferSize = buffersize
             DeleteFiles({outfile})
             LogsBuilder.AppendLine("Creating Full VPK...")
-            Using takeOutput As New ZipOutputStream(outfile)
+            Using zipoutput As New ZipOutputStream(outfile)
                 If m_vpkcompression = "None" Then
-                    takeOutput.CompressionLevel = Ionic.Zlib.CompressionLevel.None
-                    takeOutput.CompressionMethod = CompressionMethod.None
+                    zipoutput.CompressionLevel = Ionic.Zlib.CompressionLevel.None
+                    zipoutput.CompressionMethod = CompressionMethod.None
                 ElseIf m_vpkcompression = "Highest" Then
-                    takeOutput.CompressionLevel = Ionic.Zlib.CompressionLevel.BestCompression
-                    takeOutput.CompressionMethod = CompressionMethod.Deflate
+                    zipoutput.CompressionLevel = Ionic.Zlib.CompressionLevel.BestCompression
+                    zipoutput.CompressionMethod = CompressionMethod.Deflate
                 ElseIf m_vpkcompression = "Default" Then
-                    takeOutput.CompressionLevel = Ionic.Zlib.CompressionLevel.Default
-                    takeOutput.CompressionMethod = CompressionMethod.Deflate
+                    zipoutput.CompressionLevel = Ionic.Zlib.CompressionLevel.Default
+                    zipoutput.CompressionMethod = CompressionMethod.Deflate
                 ElseIf m_vpkcompression = "Lowest" Then
-                    takeOutput.CompressionLevel = Ionic.Zlib.CompressionLevel.BestSpeed
-                    takeOutput.CompressionMethod = CompressionMethod.Deflate
+                    zipoutput.CompressionLevel = Ionic.Zlib.CompressionLevel.BestSpeed
+                    zipoutput.CompressionMethod = CompressionMethod.Deflate
                 Else
-                    takeOutput.CompressionLevel = Ionic.Zlib.CompressionLevel.BestCompression
-                    takeOutput.CompressionMethod = CompressionMethod.Deflate
+                    zipoutput.CompressionLevel = Ionic.Zlib.CompressionLevel.BestCompression
+                    zipoutput.CompressionMethod = CompressionMethod.Deflate
                 End If
                 ' Entry times are stored in Windows format.
-                takeOutput.Timestamp = ZipEntryTimestamp.Windows
+                zipoutput.Timestamp = ZipEntryTimestamp.Windows
                 ' The duplicate-name check in PutNextEntry ignores case, so two files differing
                 ' only in case count as the same entry.
-                takeOutput.IgnoreCase = True
-                takeOutput.Encryption = EncryptionAlgorithm.None
-                takeOutput.Comment = "CREATED BY VPKVIEWER (C) QUABETOR 2016"
+                zipoutput.IgnoreCase = True
+                zipoutput.Encryption = EncryptionAlgorithm.None
+                zipoutput.Comment = "CREATED BY VPKVIEWER (C) QUABETOR 2016"
 
                 Dim entryname As String
                 For Each entry As KeyValuePair(Of String, Long) In searchfolders.Files
                     entryname = entry.Key.Replace(VPKFolder, "").Substring(1)
                     ' Everything written until the next PutNextEntry belongs to this entry.
-                    takeOutput.PutNextEntry(entryname)
+                    zipoutput.PutNextEntry(entryname)
                     Using _stream As New FileStream(entry.Key, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
                         Dim _buffer As Byte() = New Byte(_bufferSize - 1) {}
                         If entry.Value < _bufferSize Then
@@ -330,7 +330,7 @@ Partial Public Class MainForm
                             ' The abort flag is checked once per chunk. The exception is caught
                             ' below and only logged, so the partial output file stays on disk.
                             If IS_ABORTED Then Throw New Exception("Operation aborted.")
-                            takeOutput.Write(_buffer, 0, _bytesRead)
+                            zipoutput.Write(_buffer, 0, _bytesRead)
                             StatusStripTextUpdate(Me.StatusStripDetails, Me.ToolStripStatusLabelStatus, "Creating Full VPK: " & entryname & " - " & Format(_totalRead / _totalsize, "#0%"))
                             Application.DoEvents()
                             _bytesRead = _stream.Read(_buffer, 0, _buffer.Length)

@@ -277,9 +277,9 @@ SkipToNextFileEntry:
         Me.Cursor = Cursors.AppStarting
 
         Dim alist As New Dictionary(Of String, DataType)
-        Dim abool As Boolean = GetSelectedItems(alist)
+        Dim hasfiles As Boolean = GetSelectedItems(alist)
 
-        If abool Then
+        If hasfiles Then
             RunTool(Sub() ExtractSelectedVPK(alist))
         Else
             MessageBox.Show("No files were found in the selected folder!", "Confirmation", MessageBoxButtons.OK, MessageBoxIcon.Warning)

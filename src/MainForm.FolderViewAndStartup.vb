@@ -283,13 +283,13 @@ Partial Public Class MainForm
                 xmlfile.XmlResolver = Nothing
                 xmlfile.Load(dbname)
                 Dim dumpershash As String = "dumpers"
-                Dim suspisionshash As String = "suspisionscode"
+                Dim suspicionshash As String = "suspisionscode"
 
                 Dim node As Xml.XmlNode = xmlfile.SelectSingleNode("//params/" & dumpershash)
                 If node IsNot Nothing Then dumpershash = node.Attributes("hash").Value
 
-                node = xmlfile.SelectSingleNode("//params/" & suspisionshash)
-                If node IsNot Nothing Then suspisionshash = node.Attributes("hash").Value
+                node = xmlfile.SelectSingleNode("//params/" & suspicionshash)
+                If node IsNot Nothing Then suspicionshash = node.Attributes("hash").Value
 
                 Dim nodes As Xml.XmlNodeList = xmlfile.GetElementsByTagName("dumper")
                 LogsBuilder.Append("Dumpers Versions Count: ").Append(nodes.Count).AppendLine()

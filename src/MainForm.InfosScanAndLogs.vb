@@ -25,8 +25,8 @@ Partial Public Class MainForm
 
                 Dim strbd_result As New System.Text.StringBuilder
 
-                Dim sfox As New SfoLoader
-                sfox.Loadsfo(New MemoryStream(m_VPKDataByte.SFO))
+                Dim sfo As New SfoLoader
+                sfo.Loadsfo(New MemoryStream(m_VPKDataByte.SFO))
 
                 Dim temp As String = ""
 
@@ -77,7 +77,7 @@ Partial Public Class MainForm
                 strbd_result.AppendLine("****************************************************").AppendLine()
 
 
-                For Each xparam In sfox.paramList
+                For Each xparam In sfo.paramList
 
                     strbd_result.Append(Functions.FormatString(xparam.Name.ToString.Trim, 20) & " : ").Append(Functions.trimChar(xparam.Data.ToString.Trim)).AppendLine()
                 Next
