@@ -92,8 +92,8 @@ Partial Public Class MainForm
                 End Using
 
                 Dim BigListOfVpkPaths As New ArrayList
-                For Each diry In BigListOfFilesDirectories
-                    Dim _FullPath As String = diry.Replace(Path.DirectorySeparatorChar, "/")
+                For Each dirpath In BigListOfFilesDirectories
+                    Dim _FullPath As String = dirpath.Replace(Path.DirectorySeparatorChar, "/")
                     If _FullPath <> "" Then
                         ' This expands a directory into itself and all its ancestors. For example,
                         ' rootname "game" and directory "a/b" give "game", "game/a" and
@@ -227,10 +227,10 @@ Partial Public Class MainForm
                 Dim totalsize As Long = searchfolders.Size
 
                 Dim RootDir As String = Nothing
-                For Each ADiry As KeyValuePair(Of String, Long) In searchfolders.Files
+                For Each fileentry As KeyValuePair(Of String, Long) In searchfolders.Files
                     ' Removing the selected folder's path leaves a relative name. An entry equal
                     ' to the folder itself becomes empty and is skipped.
-                    Dim filename As String = ADiry.Key.Replace(infile, "")
+                    Dim filename As String = fileentry.Key.Replace(infile, "")
                     If filename <> "" Then
 
                         If Not BigListOfFilesDirectories.Contains(Path.GetDirectoryName(filename)) Then BigListOfFilesDirectories.Add(Path.GetDirectoryName(filename))
@@ -239,7 +239,7 @@ Partial Public Class MainForm
                         Dim fnamep As String = filename
 
                         Dim _FullPath As String = Path.GetDirectoryName(fnamep).Replace(Path.DirectorySeparatorChar, "/")
-                        Dim _rawsize As String = ADiry.Value
+                        Dim _rawsize As String = fileentry.Value
                         Dim _RealFolderPath As String = Path.GetDirectoryName(String.Concat(rootname, "/", fnamep)).Replace(Path.DirectorySeparatorChar, "/")
                         Dim _name As String = Path.GetFileName(fnamep).Replace(Path.DirectorySeparatorChar, "/")
                         TmpVpkCabinet.Add(New VPKArchive(_RealFolderPath, _name, String.Concat(rootname, "/", fnamep), -1, _rawsize))
@@ -252,8 +252,8 @@ Partial Public Class MainForm
                 Next
 
                 Dim BigListOfVpkPaths As New ArrayList
-                For Each diry In BigListOfFilesDirectories
-                    Dim _FullPath As String = diry.Replace(Path.DirectorySeparatorChar, "/")
+                For Each dirpath In BigListOfFilesDirectories
+                    Dim _FullPath As String = dirpath.Replace(Path.DirectorySeparatorChar, "/")
                     ' The root is left out here because the ancestor expansion of every other
                     ' directory already adds it.
                     If _FullPath <> "" AndAlso _FullPath <> rootname Then
