@@ -362,8 +362,6 @@ Partial Public Class MainForm
                                     Throw New Exception("Operation aborted.")
                                 End If
 
-                                ' Only the bytes of this read are searched, once for every code.
-                                Dim readpart As Byte() = If(readbytes < buffer.Length, buffer.Take(readbytes).ToArray, buffer)
                                 For Each criticalcode In criticalcodes
 
                                     If IS_ABORTED Then
@@ -372,8 +370,8 @@ Partial Public Class MainForm
 
                                     ' Each pattern is turned into bytes with ASCII encoding, so
                                     ' any non-ASCII character in criticalcodes becomes "?" before
-                                    ' the search.
-                                    Dim findcode As Long = Functions.FindByte(readpart, System.Text.Encoding.ASCII.GetBytes(criticalcode))
+                                    ' the search. Only the bytes of this read are searched.
+                                    Dim findcode As Long = Functions.FindByte(buffer, System.Text.Encoding.ASCII.GetBytes(criticalcode), readbytes)
                                     ' FindByte gives -1 when the code is absent; a hit at offset 0 counts too.
                                     If findcode >= 0 Then
                                         IS_SUSP = True
@@ -498,15 +496,13 @@ Partial Public Class MainForm
                                 Throw New Exception("Operation aborted.")
                             End If
 
-                            ' Only the bytes of this read are searched, once for every code.
-                            Dim readpart As Byte() = If(readbytes < buffer.Length, buffer.Take(readbytes).ToArray, buffer)
                             For Each criticalcode In criticalcodes
 
                                 If IS_ABORTED Then
                                     Throw New Exception("Operation aborted.")
                                 End If
 
-                                Dim findcode As Long = Functions.FindByte(readpart, System.Text.Encoding.ASCII.GetBytes(criticalcode))
+                                Dim findcode As Long = Functions.FindByte(buffer, System.Text.Encoding.ASCII.GetBytes(criticalcode), readbytes)
                                 If findcode >= 0 Then
                                     IS_SUSP = True
                                     IS_SUSP_FILE = _filename
