@@ -136,12 +136,10 @@ Partial Public Class MainForm
                             ' On failure the output is deleted, so no truncated package is left
                             ' behind.
                             File.Delete(.FileName)
-                            LogsBuilder.AppendLine(ex.Message).AppendLine()
-                            MessageBox.Show(ex.Message, "Confirmation", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                            ReportError(ex)
                         End Try
                     Catch ex As Exception
-                        LogsBuilder.AppendLine(ex.Message).AppendLine()
-                        MessageBox.Show(ex.Message, "Confirmation", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                        ReportError(ex)
                     End Try
                 End If
             End With
@@ -228,8 +226,7 @@ Partial Public Class MainForm
                         LogsBuilder.Append("CompressionLevel: ").Append(m_vpkcompression.ToString).AppendLine()
                         LogsBuilder.AppendLine("Done.").AppendLine()
                     Catch ex As Exception
-                        LogsBuilder.AppendLine(ex.Message).AppendLine()
-                        MessageBox.Show(ex.Message, "Confirmation", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                        ReportError(ex)
                     End Try
                 End If
             End With
@@ -348,12 +345,7 @@ Partial Public Class MainForm
             LogsBuilder.AppendLine("Creating Complete.").AppendLine()
             Application.DoEvents()
         Catch ex As Exception
-            ' Logging and the status update happen only while the form still has a window handle.
-            If Me.IsHandleCreated Then
-                LogsBuilder.AppendLine(ex.Message).AppendLine()
-                StatusStripTextUpdate(StatusStripDetails, ToolStripStatusLabelStatus, ex.Message)
-                Application.DoEvents()
-            End If
+            ReportWorkerError(ex)
         End Try
     End Sub
 
@@ -522,13 +514,7 @@ Partial Public Class MainForm
                 End Using
             End Using
         Catch ex As Exception
-            ' An abort or a failed read or write is reported, as the other workers report theirs,
-            ' instead of ending the program.
-            If Me.IsHandleCreated Then
-                LogsBuilder.AppendLine(ex.Message).AppendLine()
-                StatusStripTextUpdate(StatusStripDetails, ToolStripStatusLabelStatus, ex.Message)
-                Application.DoEvents()
-            End If
+            ReportWorkerError(ex)
         End Try
     End Sub
 

@@ -502,13 +502,7 @@ SkipToNextFileEntry:
             End If
 
         Catch ex As Exception
-            ' Once the form has closed, its handle is gone and the error is dropped instead of
-            ' being sent to disposed controls.
-            If Me.IsHandleCreated Then
-                LogsBuilder.AppendLine(ex.Message).AppendLine()
-                StatusStripTextUpdate(StatusStripDetails, ToolStripStatusLabelStatus, ex.Message)
-                Application.DoEvents()
-            End If
+            ReportWorkerError(ex)
         End Try
     End Sub
 #End Region

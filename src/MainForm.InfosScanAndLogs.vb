@@ -576,13 +576,7 @@ Partial Public Class MainForm
 
 
         Catch ex As Exception
-            ' The form may already be closed when the thread fails or is aborted; logging and
-            ' status updates happen only while its handle exists.
-            If Me.IsHandleCreated Then
-                LogsBuilder.AppendLine(ex.Message).AppendLine()
-                StatusStripTextUpdate(Me.StatusStripDetails, Me.ToolStripStatusLabelStatus, ex.Message)
-                Application.DoEvents()
-            End If
+            ReportWorkerError(ex)
         End Try
 
     End Sub

@@ -131,6 +131,18 @@ Partial Public Class MainForm
     End Sub
 
     ''' <summary>
+    ''' Logs a worker thread's error and shows it in the status bar. Once the form has closed, its
+    ''' handle is gone and the error is dropped instead of being sent to disposed controls.
+    ''' </summary>
+    Private Sub ReportWorkerError(ex As Exception)
+        If Me.IsHandleCreated Then
+            LogsBuilder.AppendLine(ex.Message).AppendLine()
+            StatusStripTextUpdate(StatusStripDetails, ToolStripStatusLabelStatus, ex.Message)
+            Application.DoEvents()
+        End If
+    End Sub
+
+    ''' <summary>
     ''' Runs a tool that waits for its worker. An abort raised while it waits ends here and goes to
     ''' the status bar, so the caller enables the controls again.
     ''' </summary>
