@@ -278,6 +278,10 @@ Partial Public Class MainForm
 
                 BigListOfVpkPaths.Sort()
 
+                ' Full paths here hold the folder's own separators after the root, so each is put in
+                ' the folders' form once, before the folder sizes are added up.
+                Dim tmpfolderpaths As List(Of String) = TmpVpkCabinet.Select(Function(item) item.FullPath.Replace(Path.DirectorySeparatorChar, "/").Replace("//", "/")).ToList
+
                 For Each vpkpath In BigListOfVpkPaths
                     Dim _RealFolderPath As String = Path.GetDirectoryName(vpkpath).Replace(Path.DirectorySeparatorChar, "/")
                     Dim _name As String = Path.GetFileName(vpkpath).Replace(Path.DirectorySeparatorChar, "/")
@@ -287,10 +291,8 @@ Partial Public Class MainForm
                         VpkCabinet.Add(New VPKArchive(_RealFolderPath, _name, vpkpath, VPKArchive.DataType.Folder, 0))
                         VpkCabinetFoldersCount += 1
                         Dim _size As Long = 0
-                        ' Full paths here hold the folder's own separators after the root, so they
-                        ' are put in the folders' form before the comparison.
-                        For Each tosearch As VPKArchive In TmpVpkCabinet
-                            If tosearch.FullPath.Replace(Path.DirectorySeparatorChar, "/").Replace("//", "/").StartsWith(vpkpath & "/") Then _size += tosearch.Size
+                        For position As Integer = 0 To TmpVpkCabinet.Count - 1
+                            If tmpfolderpaths(position).StartsWith(vpkpath & "/") Then _size += TmpVpkCabinet(position).Size
                         Next
                         ListBuilder.Append(vpkpath).Append(vbTab).Append(RoundBytes(_size)).AppendLine()
                         VpkCabinet(VpkCabinet.Count - 1).Size = _size
