@@ -224,7 +224,9 @@ Namespace Frame
             DrawText(g, TextTopRight, margin, StringAlignment.Far, StringAlignment.Near, color)
             DrawText(g, TextBottomLeft, margin, StringAlignment.Near, StringAlignment.Far, color)
             DrawText(g, TextBottomRight, margin, StringAlignment.Far, StringAlignment.Far, color)
-            DrawText(g, _warning, New Rectangle(margin.X, margin.Bottom - Font.Height * 2 - 4, margin.Width, Font.Height + 4), StringAlignment.Center, StringAlignment.Center, Color.Red)
+            ' Measured by TextRenderer: under Mono a custom font (PrivateFontCollection) throws on Font.Height.
+            Dim lineheight As Integer = TextRenderer.MeasureText(_warning, Font).Height
+            DrawText(g, _warning, New Rectangle(margin.X, margin.Bottom - lineheight * 2 - 4, margin.Width, lineheight + 4), StringAlignment.Center, StringAlignment.Center, Color.Red)
         End Sub
 
         Private Sub DrawText(g As Graphics, text As String, rect As Rectangle, horizontal As StringAlignment, vertical As StringAlignment, color As Color)

@@ -30,6 +30,12 @@ Public Class MainFormTests
             Dim pixel As Color = bmp.GetPixel(bmp.Width \ 2, bmp.Height - 30)
             Assert.True(pixel.B > 150 AndAlso pixel.R < 90, pixel.ToString)
         End Using
+        ' A custom font (FontFile) comes from a PrivateFontCollection, which under Mono has no height.
+        Using fonts As New Drawing.Text.PrivateFontCollection, box As New Frame.FrameBox With {.Size = New Size(320, 180), .Warning = "WARNING", .TextCenter = "Sample Game"}, bmp As New Bitmap(320, 180)
+            fonts.AddFontFile("/usr/share/fonts/truetype/dejavu/DejaVuSerif-Bold.ttf")
+            box.Font = New Font(fonts.Families(0), 12, FontStyle.Bold)
+            box.DrawToBitmap(bmp, New Rectangle(Point.Empty, bmp.Size))
+        End Using
     End Sub
 
     <Fact>
